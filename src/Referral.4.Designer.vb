@@ -1,0 +1,66 @@
+Partial Class Referral
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents chkFundus As System.Windows.Forms.CheckBox
+    Friend WithEvents chkCycloplegic As System.Windows.Forms.CheckBox
+    Friend WithEvents lblFieldsInstrument As System.Windows.Forms.Label
+    Friend WithEvents cmbFieldsInstrument As System.Windows.Forms.ComboBox
+    Friend WithEvents txtEquipmentDescription As System.Windows.Forms.TextBox
+    Friend WithEvents lblEquipmentDescription As System.Windows.Forms.Label
+    Friend WithEvents txtPressuresDate As System.Windows.Forms.TextBox
+    Friend WithEvents lblPressuresDate As System.Windows.Forms.Label
+    Friend WithEvents lblReferToPS As System.Windows.Forms.Label
+    Friend WithEvents cmbReferTo As System.Windows.Forms.ComboBox
+    Friend WithEvents lblReferTo As System.Windows.Forms.Label
+    Friend WithEvents lblGPActionPS As System.Windows.Forms.Label
+    Friend WithEvents cmbGPAction As System.Windows.Forms.ComboBox
+    Friend WithEvents lblGPAction As System.Windows.Forms.Label
+    Friend WithEvents lblUrgencyPS As System.Windows.Forms.Label
+    Friend WithEvents cmbUrgency As System.Windows.Forms.ComboBox
+    Friend WithEvents lblUrgency As System.Windows.Forms.Label
+    Friend WithEvents txtReason As System.Windows.Forms.TextBox
+    Friend WithEvents lblReason As System.Windows.Forms.Label
+    Friend WithEvents txtAdditionalInformation As System.Windows.Forms.TextBox
+    Friend WithEvents lblAdditionalInformation As System.Windows.Forms.Label
+    Friend WithEvents dgvClinicalTerms As System.Windows.Forms.DataGridView
+    Friend WithEvents colClinicalTerm As System.Windows.Forms.DataGridViewTextBoxColumn
+    Friend WithEvents btnAddClinicalTerm As System.Windows.Forms.Button
+    Friend WithEvents txtClinicalTerm As System.Windows.Forms.TextBox
+    Friend WithEvents lblClinicalTerms As System.Windows.Forms.Label
+    Friend WithEvents lblPLVADate As System.Windows.Forms.Label
+    Friend WithEvents lblPLVA As System.Windows.Forms.Label
+    Friend WithEvents lblPRVADate As System.Windows.Forms.Label
+    Friend WithEvents lblPRVA As System.Windows.Forms.Label
+    Friend WithEvents lblPreviousVAs As System.Windows.Forms.Label
+    Friend WithEvents txtPreviousRVA As System.Windows.Forms.TextBox
+    Friend WithEvents txtPreviousRVADate As System.Windows.Forms.TextBox
+    Friend WithEvents txtPreviousLVA As System.Windows.Forms.TextBox
+    Friend WithEvents txtPreviousLVADate As System.Windows.Forms.TextBox
+    Friend WithEvents pnlGPAddress As System.Windows.Forms.Panel
+    Friend WithEvents txtGPEmail As System.Windows.Forms.TextBox
+    Friend WithEvents lblGPEmail As System.Windows.Forms.Label
+    Friend WithEvents txtGPPhone As System.Windows.Forms.TextBox
+    Friend WithEvents lblGPPhone As System.Windows.Forms.Label
+    Friend WithEvents lblGPAddress As System.Windows.Forms.Label
+    Friend WithEvents txtGPPostcode As System.Windows.Forms.TextBox
+    Friend WithEvents lblGPPostcode As System.Windows.Forms.Label
+    Friend WithEvents txtGPAddress4 As System.Windows.Forms.TextBox
+    Friend WithEvents lblGPAddress4 As System.Windows.Forms.Label
+    Friend WithEvents txtGPAddress3 As System.Windows.Forms.TextBox
+    Friend WithEvents lblGPAddress3 As System.Windows.Forms.Label
+    Friend WithEvents txtGPAddress2 As System.Windows.Forms.TextBox
+    Friend WithEvents lblGPAddress2 As System.Windows.Forms.Label
+    Friend WithEvents txtGPAddress1 As System.Windows.Forms.TextBox
+    Friend WithEvents lblGPAddress1 As System.Windows.Forms.Label
+    Friend WithEvents pnlGuardianDetails As System.Windows.Forms.Panel
+    Friend WithEvents chkGuardianPostcode As System.Windows.Forms.CheckBox
+    Friend WithEvents btnCopyPatientAddress As System.Windows.Forms.Button
+    Friend WithEvents lblGuardianDetails As System.Windows.Forms.Label
+    Friend WithEvents txtGuardianPostcode As System.Windows.Forms.TextBox
+    Friend WithEvents lblGuardianForename As System.Windows.Forms.Label
+    Friend WithEvents lblGuardianPostcode As System.Windows.Forms.Label
+    Friend WithEvents txtGuardianForename As System.Windows.Forms.TextBox
+    Friend WithEvents txtGuardianAddress4 As System.Windows.Forms.TextBox
+    Friend WithEvents lblGuardianSurname As System.Windows.Forms.Label
+
+End Class

@@ -1,0 +1,137 @@
+Imports System.IO
+Imports System.Security.Cryptography
+Imports System.Text
+Imports System.Data.SqlClient
+
+Public Class Update
+
+	Dim branchTable As New DataTable
+	Public cookiePath As String = ""
+	Public exePath As String = ""
+	Public connectionString As String = ""
+
+	Private Sub btnContinue_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnContinue.Click
+		Try
+			Dim _connStr As String = DecryptText(txtCode.Text).Replace("Integrated Security=True", "Connect Timeout=60;User ID=" & txtUsername.Text & ";Password=" & DecryptText(txtPassword.Text))
+			connectionString = _connStr
+			txtCode.ReadOnly = True
+			btnContinue.Enabled = False
+			txtDBName.Enabled = False
+			txtUsername.Enabled = False
+			txtPassword.Enabled = False
+			lblInfo2.Visible = True
+			cmbBranch.Enabled = True
+			btnActivate.Enabled = True
+
+			Dim _dbName As String = "[" & txtDBName.Text.Replace("]", "]]") & "]"
+
+			Dim _qAdapter As New SqlDataAdapter
+
+			_qAdapter.SelectCommand = New SqlCommand
+			_qAdapter.SelectCommand.Connection = New SqlConnection(_connStr)
+			_qAdapter.SelectCommand.CommandType = CommandType.Text
+			_qAdapter.SelectCommand.CommandText = "SELECT InternalName, BranchID" & _
+													" FROM " & _dbName & ".dbo.Branch"
+
+			_qAdapter.SelectCommand.Connection.Open()
+			_qAdapter.Fill(branchTable)
+			_qAdapter.SelectCommand.Connection.Close()
+			_qAdapter.Dispose()
+
+			cmbBranch.DataSource = branchTable
+			cmbBranch.DisplayMember = "InternalName"
+			cmbBranch.ValueMember = "BranchID"
+			cmbBranch.SelectedIndex = 0
+
+			Dim _qAdapter2 As New SqlDataAdapter
+			Dim _qTable2 As New DataTable
+
+			_qAdapter2.SelectCommand = New SqlCommand
+			_qAdapter2.SelectCommand.Connection = New SqlConnection(_connStr)
+			_qAdapter2.SelectCommand.CommandText = "SELECT TOP 1 C.TempFilePath" & _
+												   " FROM " & _dbName & ".dbo.Computer C" & _
+												   " WHERE C.ComputerName = @ComputerName"
+			_qAdapter2.SelectCommand.Parameters.AddWithValue("@ComputerName", Environment.MachineName)
+
+			_qAdapter2.SelectCommand.Connection.Open()
+			_qAdapter2.Fill(_qTable2)
+			_qAdapter2.SelectCommand.Connection.Close()
+			_qAdapter2.Dispose()
+
+			If _qTable2.Rows.Count = 0 OrElse _qTable2.Rows(0).Item(0).ToString.Replace(" ", "") = "" Then
+				cookiePath = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments).TrimEnd("\"c) & "\LastPatient.txt"
+			Else
+				cookiePath = _qTable2.Rows(0).Item(0).ToString.TrimEnd("\"c) & "\LastPatient.txt"
+			End If
+			_qTable2.Dispose()
+
+			exePath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\NHSReferrals.exe"
+
+
+		Catch ex As Exception
+			MessageBox.Show("An unexpected error occurred whilst attempting to install i-Clarity. Please contact support for assistance, quoting the error message below." & vbLf & vbLf & "Error Message: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+			Application.Exit()
+		End Try
+
+	End Sub
+
+	Private Sub btnActivate_Click(sender As Object, e As EventArgs) Handles btnActivate.Click
+		Try
+			Dim _filePath As String = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\NHSRef Connection Details.txt"
+			Dim streamReader As New StreamReader(_filePath)
+			streamReader.ReadLine()
+			Dim _apiString As String = streamReader.ReadLine
+			streamReader.Dispose()
+
+			Dim streamWriter As New StreamWriter(_filePath, False)
+			streamWriter.WriteLine(txtCode.Text)
+			streamWriter.WriteLine(_apiString)
+			streamWriter.WriteLine(txtUsername.Text)
+			streamWriter.WriteLine(txtPassword.Text)
+			streamWriter.Dispose()
+
+			_filePath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\Config.txt"
+			Dim streamWriter2 As New StreamWriter(_filePath, False)
+			streamWriter2.WriteLine(cmbBranch.SelectedValue.ToString)
+			streamWriter2.WriteLine(cookiePath)
+			streamWriter2.WriteLine(exePath)
+			streamWriter2.WriteLine("False")
+			streamWriter2.WriteLine(" ")
+			streamWriter2.WriteLine("-------")
+			streamWriter2.WriteLine(" ")
+			streamWriter2.WriteLine("BranchID")
+			streamWriter2.WriteLine("Path to i-Clarity cookie")
+			streamWriter2.WriteLine("Exe Path")
+			streamWriter2.WriteLine("Run setup")
+			streamWriter2.Dispose()
+
+			Me.Close()
+		Catch ex As Exception
+			MessageBox.Show("An unexpected error occurred whilst attempting to install i-Clarity. Please contact support for assistance, quoting the error message below." & vbLf & vbLf & "Error Message: " & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+			Application.Exit()
+		End Try
+	End Sub
+
+	Private Function DecryptText(ByVal strText As String) As String
+		Return Decrypt(strText, "YOUR_KEY")
+	End Function
+
+	Private Function Decrypt(ByVal strText As String, ByVal sDecrKey As String) As String
+		Dim byKey As Byte() = {}
+		Dim IV() As Byte = {&H12, &H34, &H56, &H78, &H90, &HAB, &HCD, &HEF}
+		Dim inputByteArray(strText.Length) As Byte
+
+		byKey = System.Text.Encoding.UTF8.GetBytes(Microsoft.VisualBasic.Left(sDecrKey, 8))
+		Dim des As New DESCryptoServiceProvider()
+		inputByteArray = Convert.FromBase64String(strText)
+		Dim ms As New MemoryStream()
+		Dim cs As New CryptoStream(ms, des.CreateDecryptor(byKey, IV), CryptoStreamMode.Write)
+		cs.Write(inputByteArray, 0, inputByteArray.Length)
+		cs.FlushFinalBlock()
+		Return System.Text.Encoding.UTF8.GetString(ms.ToArray)
+	End Function
+
+	Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
+		Application.Exit()
+	End Sub
+End Class
