@@ -74,32 +74,10 @@ Partial Public Class Referral
     ''' </summary>
     Private utilitiesConnString As String
     ''' <summary>
-    ''' In a VB declaration list the trailing As String applies to every name before it, so all nine
-    ''' branch fields are String, and any name added to this list takes that type too.
-    ''' </summary>
-    Private branchAddress2 As String
-    Private branchAddress3 As String
-    Private branchAddress4 As String
-    Private branchPostcode As String
-    Private branchEmail As String
-    Private branchPhone As String
-    ''' <summary>
-    ''' The same rule applies here: AILeft, AIRight and AIOther are all String and hold Nothing, not
-    ''' an empty string, until assigned.
-    ''' </summary>
-    Private AIRight As String
-    Private AIOther As String
-    ''' <summary>
     ''' Color is a structure, so until this is assigned it holds Color.Empty, which is not a visible
     ''' colour.
     ''' </summary>
     Private cmbColor As Color
-    'Variables for accessing postcode lookup web service
-    ''' <summary>
-    ''' All three are String by the same rule, and each is Nothing until assigned.
-    ''' </summary>
-    Private PCPassword As String
-    Private PCCalled As String
     'Variables to store links to file paths
     Private glPatientFoldersPath As String
     Private glPatientIdentifier As Integer

@@ -12,7 +12,7 @@ Public Class Update
 
 	Private Sub btnContinue_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnContinue.Click
 		Try
-			Dim _connStr As String = DecryptText(txtCode.Text).Replace("Integrated Security=True", "Connect Timeout=60;User ID=" & txtUsername.Text & ";Password=" & DecryptText(txtPassword.Text))
+			Dim _connStr As String = BuildConnectionString(txtCode.Text, txtUsername.Text, txtPassword.Text)
 			connectionString = _connStr
 			txtCode.ReadOnly = True
 			btnContinue.Enabled = False
@@ -112,11 +112,16 @@ Public Class Update
 		End Try
 	End Sub
 
-	Private Function DecryptText(ByVal strText As String) As String
+	'The connection code with its integrated security replaced by the timeout, user and password
+	Friend Shared Function BuildConnectionString(code As String, username As String, password As String) As String
+		Return DecryptText(code).Replace("Integrated Security=True", "Connect Timeout=60;User ID=" & username & ";Password=" & DecryptText(password))
+	End Function
+
+	Private Shared Function DecryptText(ByVal strText As String) As String
 		Return Decrypt(strText, "YOUR_KEY")
 	End Function
 
-	Private Function Decrypt(ByVal strText As String, ByVal sDecrKey As String) As String
+	Private Shared Function Decrypt(ByVal strText As String, ByVal sDecrKey As String) As String
 		Dim byKey As Byte() = {}
 		Dim IV() As Byte = {&H12, &H34, &H56, &H78, &H90, &HAB, &HCD, &HEF}
 		Dim inputByteArray(strText.Length) As Byte

@@ -17,12 +17,12 @@ Public Interface PostCoderWebSOAPPortType
     '''<remarks/>
     <System.ServiceModel.OperationContractAttribute(Action:="http://www.postcoderwebsoap.co.uk/websoap/utf-8/websoap.php/getThrfareAddresses", ReplyAction:="*"),  _
      System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=true, Style:=System.ServiceModel.OperationFormatStyle.Rpc, Use:=System.ServiceModel.OperationFormatUse.Encoded),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(MatchAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(MatchAddressAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(PremiseList)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(PremiseListAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(ThrfareAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(UpdatedPostCode))>  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(MatchAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(MatchAddressAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(PremiseList)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(PremiseListAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(ThrfareAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(UpdatedPostCode))>  _
     Function getThrfareAddresses(ByVal postcode As String, ByVal identifier As String, ByVal username As String, ByVal password As String) As <System.ServiceModel.MessageParameterAttribute(Name:="return")> ThrfareAddressResult
     
     '''<remarks/>
@@ -32,12 +32,12 @@ Public Interface PostCoderWebSOAPPortType
     '''<remarks/>
     <System.ServiceModel.OperationContractAttribute(Action:="http://www.postcoderwebsoap.co.uk/websoap/utf-8/websoap.php/getPremiseList", ReplyAction:="*"),  _
      System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=true, Style:=System.ServiceModel.OperationFormatStyle.Rpc, Use:=System.ServiceModel.OperationFormatUse.Encoded),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(MatchAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(MatchAddressAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(PremiseList)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(PremiseListAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(ThrfareAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(UpdatedPostCode))>  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(MatchAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(MatchAddressAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(PremiseList)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(PremiseListAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(ThrfareAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(UpdatedPostCode))>  _
     Function getPremiseList(ByVal postcode As String, ByVal identifier As String, ByVal username As String, ByVal password As String) As <System.ServiceModel.MessageParameterAttribute(Name:="return")> PremiseListResult
     
     '''<remarks/>
@@ -47,12 +47,12 @@ Public Interface PostCoderWebSOAPPortType
     '''<remarks/>
     <System.ServiceModel.OperationContractAttribute(Action:="http://www.postcoderwebsoap.co.uk/websoap/utf-8/websoap.php/getMatchAddress", ReplyAction:="*"),  _
      System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=true, Style:=System.ServiceModel.OperationFormatStyle.Rpc, Use:=System.ServiceModel.OperationFormatUse.Encoded),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(MatchAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(MatchAddressAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(PremiseList)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(PremiseListAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(ThrfareAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(UpdatedPostCode))>  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(MatchAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(MatchAddressAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(PremiseList)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(PremiseListAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(ThrfareAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(UpdatedPostCode))>  _
     Function getMatchAddress(ByVal inputString As String, ByVal identifier As String, ByVal username As String, ByVal password As String) As <System.ServiceModel.MessageParameterAttribute(Name:="return")> MatchAddressResult
     
     '''<remarks/>
@@ -62,12 +62,12 @@ Public Interface PostCoderWebSOAPPortType
     '''<remarks/>
     <System.ServiceModel.OperationContractAttribute(Action:="http://www.postcoderwebsoap.co.uk/websoap/utf-8/websoap.php/getGrids", ReplyAction:="*"),  _
      System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=true, Style:=System.ServiceModel.OperationFormatStyle.Rpc, Use:=System.ServiceModel.OperationFormatUse.Encoded),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(MatchAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(MatchAddressAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(PremiseList)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(PremiseListAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(ThrfareAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(UpdatedPostCode))>  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(MatchAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(MatchAddressAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(PremiseList)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(PremiseListAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(ThrfareAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(UpdatedPostCode))>  _
     Function getGrids(ByVal postcode As String, ByVal identifier As String, ByVal username As String, ByVal password As String) As <System.ServiceModel.MessageParameterAttribute(Name:="return")> GridsResult
     
     '''<remarks/>
@@ -77,12 +77,12 @@ Public Interface PostCoderWebSOAPPortType
     '''<remarks/>
     <System.ServiceModel.OperationContractAttribute(Action:="http://www.postcoderwebsoap.co.uk/websoap/utf-8/websoap.php/getPostzon", ReplyAction:="*"),  _
      System.ServiceModel.XmlSerializerFormatAttribute(SupportFaults:=true, Style:=System.ServiceModel.OperationFormatStyle.Rpc, Use:=System.ServiceModel.OperationFormatUse.Encoded),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(MatchAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(MatchAddressAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(PremiseList)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(PremiseListAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(ThrfareAddress)),  _
-     System.ServiceModel.ServiceKnownTypeAttribute([GetType]:=GetType(UpdatedPostCode))>  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(MatchAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(MatchAddressAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(PremiseList)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(PremiseListAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(ThrfareAddress)),  _
+     System.ServiceModel.ServiceKnownTypeAttribute(GetType(UpdatedPostCode))>  _
     Function getPostzon(ByVal postcode As String, ByVal identifier As String, ByVal username As String, ByVal password As String) As <System.ServiceModel.MessageParameterAttribute(Name:="return")> PostzonResult
     
     '''<remarks/>
