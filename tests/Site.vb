@@ -1,0 +1,36 @@
+Imports System.Data
+Imports System.Data.SqlClient
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' The demo site of stubs/ (loaded by stubs/up), set up for the program as its start sets it up:
+''' branch 1, the sample cookie, and the connection to the SQL Server stand-in.
+''' </summary>
+Public Module Site
+
+    Public ReadOnly Root As String = Path.GetFullPath(Path.Combine(AppContext.BaseDirectory, "..", "..", "..", ".."))
+    Public ReadOnly DetailsFile As String = Path.Combine(Root, "stubs", "NHSRef Connection Details.txt")
+
+    Public Function Start() As String
+        Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
+        File.WriteAllLines(Path.Combine(folder, "Config.txt"), {"1", Path.Combine(Root, "stubs", "LastPatient.txt"), "NHSReferrals.exe", "False"})
+        File.Copy(DetailsFile, Path.Combine(folder, "NHSRef Connection Details.txt"))
+        NHSReferrals.Globals.LoadConfiguration(folder)
+        Ui.Reset()
+        Return NHSReferrals.My.MySettings.Default.NHSReferralsConnectionString
+    End Function
+
+    ''' <summary>Runs SQL through the stand-in, with @p0, @p1... for the values.</summary>
+    Public Function Query(sql As String, ParamArray values As Object()) As DataTable
+        Dim table As New DataTable
+        Using adapter As New SqlDataAdapter(sql, NHSReferrals.My.MySettings.Default.NHSReferralsConnectionString)
+            For i As Integer = 0 To values.Length - 1
+                adapter.SelectCommand.Parameters.AddWithValue("@p" & i, values(i))
+            Next
+            adapter.Fill(table)
+        End Using
+        Return table
+    End Function
+
+End Module
