@@ -398,7 +398,7 @@ Partial Public Class Referral
                         Dim parts() As String
                         Dim sSearchSecond As String = ""
                         Dim sSearchEnd As String
-                        parts = CStr(pressureDataTable.Rows(0).Item("RightNotes")).Split(sSearch, 2, StringSplitOptions.RemoveEmptyEntries)
+                        parts = CStr(pressureDataTable.Rows(0).Item("RightNotes")).Split(sSearch, 2, StringSplitOptions.None)
                         If parts.Count > 1 Then
                             Dim textToSearch As String = parts(1)
                             sSearchEnd = System.Environment.NewLine
@@ -426,7 +426,7 @@ Partial Public Class Referral
                         Dim parts() As String
                         Dim sSearchSecond As String = ""
                         Dim sSearchEnd As String
-                        parts = CStr(pressureDataTable.Rows(0).Item("LeftNotes")).Split(sSearch, 2, StringSplitOptions.RemoveEmptyEntries)
+                        parts = CStr(pressureDataTable.Rows(0).Item("LeftNotes")).Split(sSearch, 2, StringSplitOptions.None)
                         If parts.Count > 1 Then
                             Dim textToSearch As String = parts(1)
                             sSearchEnd = System.Environment.NewLine

@@ -498,7 +498,8 @@ Partial Public Class Referral
                     Case Windows.Forms.DialogResult.Cancel
                         'simply disregard the action
                     Case Windows.Forms.DialogResult.Yes
-                        SaveReferral() 'This also closes the form so no need to do again here
+                        SaveReferral()
+                        Me.Close()
                     Case Windows.Forms.DialogResult.No
                         Me.Close()
                 End Select

@@ -30,7 +30,7 @@ VALUES (1, '2026-11-20 09:30:00', 1, '6/24', '6/18', 0.00, -0.75, 180.0, -2.50, 
         -2, 1.5, NULL, NULL,
         '6/12', '6/9', 2.50, 2.50, 'N8', 'N6', '6/9', '6/6',
         '2026-11-20 09:45:00', 'Non-contact tonometer', 24.0, 23.0, 24.0, 25.0, 18.0, 18.0, 17.0, 19.0,
-        CONCAT('Disc Appearance: pale, cupped', CHAR(13), CHAR(10), 'Lens: clear'), CONCAT('Disc Appearance: pink, healthy', CHAR(13), CHAR(10)),
+        CONCAT('Disc Appearance: pale, cupped', CHAR(10), 'Lens: clear'), CONCAT('Lens: clear', CHAR(10), 'Disc Appearance: pink, healthy', CHAR(10)),
         'Blurred distance vision', 'Refer for raised pressure');
 
 INSERT INTO NHSVAMeasure (NHSVAMeasureID, VAMeasureName) VALUES (1, 'Snellen'), (2, 'LogMAR');
@@ -38,8 +38,14 @@ INSERT INTO NHSFieldsEquipment (NHSFieldsEquipmentID, EquipmentName) VALUES (1, 
 INSERT INTO NHSComputerDefault (ComputerID, NHSVAMeasureID, NHSFieldsEquipmentID)
 SELECT c.ComputerID, 1, 1 FROM Computer c WHERE c.ComputerName = @ComputerName;
 
-INSERT INTO NHSReferral (PatientID, UserAccountID, LastUpdatedBy, ReferralDate, DOB, Title, Forename, Surname, Gender, UserTitle, UserForename, UserSurname, State)
-VALUES (1, 1, 1, CURDATE() - INTERVAL 2 DAY, '1950-03-14', 'Mrs', 'Jane', 'Doe', 'Female', 'Mr', 'Adam', 'Optom', ''),
-       (1, 1, 1, CURDATE() - INTERVAL 5 DAY, '1950-03-14', 'Mrs', 'Jane', 'Doe', 'Female', 'Mr', 'Adam', 'Optom', ''),
-       (1, 1, 1, CURDATE() - INTERVAL 30 DAY, '1950-03-14', 'Mrs', 'Jane', 'Doe', 'Female', 'Mr', 'Adam', 'Optom', ''),
-       (2, 1, 1, CURDATE() - INTERVAL 1 DAY, '1988-07-01', 'Mr', 'Tom', 'Roe', 'Male', 'Mr', 'Adam', 'Optom', '');
+INSERT INTO NHSReferral (NHSReferralID, PatientID, UserAccountID, LastUpdatedBy, ReferralDate, DOB, Title, Forename, Surname, Gender, UserTitle, UserForename, UserSurname, State, ServiceGUID, SubmittedToID, DateSubmitted)
+VALUES (1, 1, 1, 1, CURDATE() - INTERVAL 2 DAY, '1950-03-14', 'Mrs', 'Jane', 'Doe', 'Female', 'Mr', 'Adam', 'Optom', '', '', 0, NULL),
+       (2, 1, 1, 1, CURDATE() - INTERVAL 5 DAY, '1950-03-14', 'Mrs', 'Jane', 'Doe', 'Female', 'Mr', 'Adam', 'Optom', '', '', 0, NULL),
+       (3, 1, 1, 1, CURDATE() - INTERVAL 30 DAY, '1950-03-14', 'Mrs', 'Jane', 'Doe', 'Female', 'Mr', 'Adam', 'Optom', 'Accepted', 'CIN-0001', 1, CURDATE() - INTERVAL 29 DAY),
+       (4, 2, 1, 1, CURDATE() - INTERVAL 1 DAY, '1988-07-01', 'Mr', 'Tom', 'Roe', 'Male', 'Mr', 'Adam', 'Optom', '', '', 0, NULL);
+
+INSERT INTO NHSReferralClinicalTerm (NHSReferralID, TermText) VALUES (3, 'Raised intraocular pressure');
+
+INSERT INTO NHSJSONAudit (NHSReferralID, NHSSupplierID, Action, ServiceGUID, JSON, DateTimeStamp)
+VALUES (3, 1, 'S', 'CIN-0001', '{\n\t"dateOfReferral" : "2026-11-16",\n\t"patient" : {\n\t"NHSNumber" : "943 476 5919"\n\t}\n}', CURDATE() - INTERVAL 29 DAY + INTERVAL 10 HOUR),
+       (3, 1, 'C', 'CIN-0001', '{\n\t"referralID" : "CIN-0001"\n\t}\n\t', CURDATE() - INTERVAL 28 DAY + INTERVAL 9 HOUR);

@@ -4,7 +4,8 @@ Imports System.Reflection
 ''' Drives the program's forms as a user would. Clicks go through each control's own OnClick, and the
 ''' modal dialogs the program opens (message boxes and its own forms) are answered from a queue by a
 ''' timer that runs inside their modal loops. Every message box shown is recorded in Messages; one
-''' that nothing answers is closed with its first button.
+''' that nothing answers is closed with its first button. A form still open a minute after Reset
+''' is closed, and the test fails.
 ''' </summary>
 Public Class Ui
 
@@ -12,11 +13,13 @@ Public Class Ui
     Private Shared ReadOnly answers As New Queue(Of KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form)))
     Private Shared failure As Exception
     Private Shared timer As Timer
+    Private Shared deadline As Date
 
     Public Shared Sub Reset()
         Messages.Clear()
         answers.Clear()
         failure = Nothing
+        deadline = Now.AddSeconds(60)
         If timer IsNot Nothing Then timer.Dispose()
         timer = New Timer With {.Interval = 50}
         AddHandler timer.Tick, AddressOf Tick
@@ -79,7 +82,13 @@ Public Class Ui
     ' that the dialogs it opens in turn are answered by later ticks.
     Private Shared Sub Tick(sender As Object, e As EventArgs)
         Dim top As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
-        If top Is Nothing OrElse top.Tag Is "answered" Then Return
+        If top Is Nothing Then Return
+        If Now > deadline AndAlso top.Modal Then
+            failure = New TimeoutException("Still open: " & top.Text)
+            top.Close()
+            Return
+        End If
+        If top.Tag Is "answered" Then Return
         Dim isMessage As Boolean = top.GetType().Name = "MessageBoxForm"
 
         Dim act As Action(Of Form) = Nothing
