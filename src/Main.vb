@@ -322,7 +322,7 @@ Public Class Main
             Return ""
         End If
 
-        Return Decrypt(strText, "<ENCRYPTION_KEY>")
+        Return Decrypt(strText, "YOUR_KEY")
 
     End Function
 
@@ -352,7 +352,7 @@ Public Class Main
         'PARAMETERS: Takes the String
         'RETURNS: Encrypted String
 
-        Return Encrypt(strText, "<ENCRYPTION_KEY>")
+        Return Encrypt(strText, "YOUR_KEY")
 
     End Function
 

@@ -55,8 +55,9 @@ Partial Public Class Suppliers
     End Sub
 
     Private Sub dgvSuppliers_RowEnter(sender As Object, e As DataGridViewCellEventArgs) Handles dgvSuppliers.RowEnter
-        ' A row index of -1 is ignored, so selectedIndex never goes back to -1 once set.
-        If (e.RowIndex) > -1 Then
+        ' A row index of -1 is ignored, so selectedIndex never goes back to -1 once set. So is a row
+        ' entered before its name is in it, as the grid may do while Suppliers_Load adds the rows.
+        If (e.RowIndex) > -1 AndAlso dgvSuppliers.Rows(e.RowIndex).Cells(0).Value IsNot Nothing Then
             lblSelected.Text = "SELECTED SUPPLIER: " & dgvSuppliers.Rows(e.RowIndex).Cells(0).Value.ToString
             selectedIndex = e.RowIndex
         End If

@@ -12,6 +12,7 @@ Module Program
         Next
 
         Call New TdsServer(CInt(settings("SqlPort")), settings("MariaDB")).Start()
+        Call New SupplierServices(CInt(settings("SupplierPort")), settings).Start()
         Console.WriteLine("Stand-ins running")
         Thread.Sleep(Timeout.Infinite)
     End Sub

@@ -49,3 +49,16 @@ INSERT INTO NHSReferralClinicalTerm (NHSReferralID, TermText) VALUES (3, 'Raised
 INSERT INTO NHSJSONAudit (NHSReferralID, NHSSupplierID, Action, ServiceGUID, JSON, DateTimeStamp)
 VALUES (3, 1, 'S', 'CIN-0001', '{\n\t"dateOfReferral" : "2026-11-16",\n\t"patient" : {\n\t"NHSNumber" : "943 476 5919"\n\t}\n}', CURDATE() - INTERVAL 29 DAY + INTERVAL 10 HOUR),
        (3, 1, 'C', 'CIN-0001', '{\n\t"referralID" : "CIN-0001"\n\t}\n\t', CURDATE() - INTERVAL 28 DAY + INTERVAL 9 HOUR);
+
+-- Branch 1's accounts with every referral supplier, branch 2's with Cinapsis alone, all at the
+-- supplier stand-in (@SupplierUrl); keys encrypted as the program decrypts them
+INSERT INTO NHSBranchData (BranchID, NHSSupplierID, APIEndpoint, APIStatusEndpoint, APIPDFEndpoint, APIKey, APIVersion, APIKeyEndpoint, APICreateEndpoint, APIClientID)
+VALUES (1, 1, CONCAT(@SupplierUrl, '/cinapsis/referrals'), CONCAT(@SupplierUrl, '/cinapsis/referrals/{referralID}'), CONCAT(@SupplierUrl, '/cinapsis/referrals/{referralID}/pdf'), 'tf5Qv+ngEnJAT3rWYkvxHA==', '', '', '', ''),
+       (1, 2, CONCAT(@SupplierUrl, '/opera/referrals'), CONCAT(@SupplierUrl, '/opera/referrals/status'), CONCAT(@SupplierUrl, '/opera/referrals/{referralID}/pdf'), 'wvd2QER0m0KBxziqzg715w==', '', '', '', ''),
+       (1, 3, CONCAT(@SupplierUrl, '/evonnect/referrals'), CONCAT(@SupplierUrl, '/evonnect/referrals/{referralID}'), CONCAT(@SupplierUrl, '/evonnect/referrals/{referralID}/pdf'), 'GeICWC6l4Y2KdD45W5l1Fg==', '2',
+        CONCAT(@SupplierUrl, '/evonnect/apikey'), CONCAT(@SupplierUrl, '/evonnect/apikey'), 'qHQ8PQBFPm6/Rw8bFkN0Ig=='),
+       (1, 4, CONCAT(@SupplierUrl, '/eyev/referrals'), CONCAT(@SupplierUrl, '/eyev/referrals/{referralid}'), CONCAT(@SupplierUrl, '/eyev/referrals/{referralID}/pdf'), 'ScojqUM1o5xzYJPQwLgXhw==', '', '', '', ''),
+       (1, 5, CONCAT(@SupplierUrl, '/rego/referrals'), CONCAT(@SupplierUrl, '/rego/referrals/{referralID}'), CONCAT(@SupplierUrl, '/rego/referrals/{referralID}/pdf'), 'WC35gY6s1UY3mBT7fC8Qow==', '', '', '', ''),
+       (1, 6, CONCAT(@SupplierUrl, '/optimed/referrals'), CONCAT(@SupplierUrl, '/optimed/referrals/{referralID}'), CONCAT(@SupplierUrl, '/optimed/referrals/{referralID}/pdf'), 'XBNTiJKIccCTRim7+hPXMu+MZgzjVmut', '1', '', '', ''),
+       (1, 7, CONCAT(@SupplierUrl, '/optimed-test/referrals'), CONCAT(@SupplierUrl, '/optimed-test/referrals/{referralID}'), CONCAT(@SupplierUrl, '/optimed-test/referrals/{referralID}/pdf'), 'XBNTiJKIccDvG1webTYHpcxrb/IYUbsW', '1', '', '', ''),
+       (2, 1, CONCAT(@SupplierUrl, '/cinapsis/referrals'), CONCAT(@SupplierUrl, '/cinapsis/referrals/{referralID}'), CONCAT(@SupplierUrl, '/cinapsis/referrals/{referralID}/pdf'), 'tf5Qv+ngEnJAT3rWYkvxHA==', '', '', '', '');

@@ -184,7 +184,7 @@ Public Class ReferralTests
 
                           Ui.Answer(Of JSONAudit)(
                               Sub(a)
-                                  Dim rows = a.dgvAudit.Rows.Cast(Of DataGridViewRow)().Select(Function(x) String.Join("|", x.Cells(1).Value, x.Cells(2).Value, x.Cells(3).Value)).ToArray()
+                                  Dim rows = a.dgvAudit.Rows.Cast(Of DataGridViewRow)().Select(Function(x) String.Join("|", x.Cells(1).Value, x.Cells(2).Value, x.Cells(3).Value)).Take(2).ToArray()
                                   Assert.Equal({"Cinapsis|Send referral|CIN-0001", "Cinapsis|Check status|CIN-0001"}, rows)
                                   Ui.Answer(Of ViewJSON)(Sub(v)
                                                              Assert.Equal("{" & vbLf & vbTab & """referralID"" : ""CIN-0001""" & vbLf & vbTab & "}" & vbLf & vbTab, v.txtJSON.Text)

@@ -33,4 +33,17 @@ Public Module Site
         Return table
     End Function
 
+    ''' <summary>The setting of stubs/stubs.settings with this name.</summary>
+    Public Function Setting(name As String) As String
+        Return File.ReadAllLines(Path.Combine(Root, "stubs", "stubs.settings")).First(Function(l) l.StartsWith(name & "=")).Substring(name.Length + 1)
+    End Function
+
+    ''' <summary>Sends a request to the supplier stand-in, its control routes included, and returns the answer.</summary>
+    Public Function Supplier(route As String, Optional body As String = Nothing) As String
+        Using client As New Net.WebClient
+            Dim url As String = "http://127.0.0.1:" & Setting("SupplierPort") & "/" & route
+            Return If(body Is Nothing, client.DownloadString(url), client.UploadString(url, body))
+        End Using
+    End Function
+
 End Module

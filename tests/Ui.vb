@@ -26,10 +26,10 @@ Public Class Ui
         timer.Start()
     End Sub
 
-    ''' <summary>The next message box is answered with the button of this text.</summary>
+    ''' <summary>The next message box or file dialog is answered with the button of this text.</summary>
     Public Shared Sub Answer(button As String)
         answers.Enqueue(New KeyValuePair(Of Func(Of Form, Boolean), Action(Of Form))(
-            Function(f) f.GetType().Name = "MessageBoxForm", Sub(f) Press(f, button)))
+            Function(f) f.GetType().Namespace = "System.Windows.Forms", Sub(f) Press(f, button)))
     End Sub
 
     ''' <summary>The next dialog of type T, once open, is handed to act.</summary>
@@ -74,8 +74,10 @@ Public Class Ui
         GetType(Control).GetMethod("OnValidated", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(control, {EventArgs.Empty})
     End Sub
 
-    Private Shared Sub Press(f As Form, button As String)
-        f.Controls.OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = button).PerformClick()
+    Private Shared Sub Press(f As Control, button As String)
+        Dim all As Func(Of Control, IEnumerable(Of Control)) = Nothing
+        all = Function(c) c.Controls.Cast(Of Control)().SelectMany(Function(k) {k}.Concat(all(k)))
+        all(f).OfType(Of Button)().First(Function(b) b.Text.Replace("&", "") = button).PerformClick()
     End Sub
 
     ' Acts on the topmost open form only. An answer runs after the tick, from the message loop, so
