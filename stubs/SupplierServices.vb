@@ -2,9 +2,9 @@
 ' 5 Rego, 6 Optimed, 7 Optimed test), one HTTP server on 127.0.0.1 with each supplier's routes under
 ' its own prefix, as the program's calls use them. Each request must carry its supplier's key in the
 ' header that supplier reads (api-key; EVonnect's in braces; Rego's Authorization) and, on the
-' referral routes of a supplier that takes one, its Accept-Version. Posted referrals are kept in memory with a status: a new
-' one is "Submitted", and its PDF, made from the posted JSON, exists once the supplier has set it
-' "Accepted". For the tests and the demo, POST /control/{prefix}/referrals/{id}/status (body: the
+' referral routes of a supplier that takes one, its Accept-Version. Posted referrals are kept in
+' memory with a status: a new one is "Submitted", and its PDF, made from the posted JSON, exists
+' once the supplier has set it "Accepted". For the tests and the demo, POST /control/{prefix}/referrals/{id}/status (body: the
 ' new status) acts as the supplier's own staff, and POST /control/evonnect/expiry (body: a date)
 ' sets when the current EVonnect key expires.
 Imports System.Collections.Concurrent

@@ -1,6 +1,7 @@
 -- Demo site data for the SQL Server stand-in, as the practice system would hold it: two branches,
 -- this computer (@ComputerName, its cookie folder @CookieFolder, set by stubs/up), users, a GP,
--- a patient with two sight tests, and three referrals.
+-- patients with sight tests, referrals (one submitted, with its JSON audit), and the branches'
+-- supplier accounts at the supplier stand-in (@SupplierUrl, set by stubs/up).
 INSERT INTO Branch (BranchID, InternalName, BranchName, ODSCode, Address1, Address2, Address3, Address4, Postcode, Email, Phone, PatientFoldersPath)
 VALUES (1, 'Main Street', 'Main Street Opticians', 'FA123', '1 Main Street', 'Kingsmead', 'Northtown', 'Northshire', 'NT1 1AA', 'main@example.org', '01632 960001', '/tmp/NHSReferrals/Patients'),
        (2, 'High Street', 'High Street Opticians', 'FA456', '9 High Street', '', 'Southtown', 'Southshire', 'ST2 2BB', 'high@example.org', '01632 960002', '/tmp/NHSReferrals/Patients');

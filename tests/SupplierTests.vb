@@ -88,4 +88,108 @@ Public Class SupplierTests
         main.Close()
     End Sub
 
+    <Theory>
+    <InlineData(1, "cinapsis")>
+    <InlineData(2, "opera")>
+    <InlineData(3, "evonnect")>
+    <InlineData(4, "eyev")>
+    <InlineData(5, "rego")>
+    <InlineData(6, "optimed")>
+    Public Sub CheckStatusShowsAndRecordsTheSupplierStatus(supplierID As Integer, prefix As String)
+        Site.Start()
+        Dim main As New Main
+        main.Show()
+        Dim id As Integer = Submitted(main, supplierID)
+        Dim guid As String = CStr(Referral(id)("ServiceGUID"))
+        Site.Supplier("control/" & prefix & "/referrals/" & guid & "/status", "Triaged")
+
+        Open(main, id, Sub(r)
+                           Ui.Click(r.btnCheckStatus)
+                           Assert.Equal("Triaged", r.txtStatus.Text)
+                           Ui.Click(r.btnClose)
+                       End Sub)
+
+        Assert.Equal("Triaged", Ui.Messages.Last())
+        Assert.Equal("Triaged", CStr(Referral(id)("State")))
+        Dim audit As Data.DataRow = Query("SELECT * FROM dbo.NHSJSONAudit WHERE NHSReferralID = @p0 AND Action = 'C'", id).Rows(0)
+        Assert.Contains("""referralID"" : """ & guid & """", CStr(audit("JSON")))
+        main.Close()
+    End Sub
+
+    <Theory>
+    <InlineData(1, "cinapsis")>
+    <InlineData(2, "opera")>
+    <InlineData(3, "evonnect")>
+    <InlineData(4, "eyev")>
+    <InlineData(5, "rego")>
+    <InlineData(6, "optimed")>
+    Public Sub PdfIsDownloadedIntoThePatientsFolderOnceTheSupplierHasOne(supplierID As Integer, prefix As String)
+        Site.Start()
+        Dim main As New Main
+        main.Show()
+        Dim id As Integer = Submitted(main, supplierID)
+        Dim guid As String = CStr(Referral(id)("ServiceGUID"))
+        Dim pdf As String = "/tmp/NHSReferrals/Patients/1001/E-Referrals/Referral Jane Doe " & Now.ToString("yyyyMMdd") & ".pdf"
+        File.Delete(pdf)
+
+        Open(main, id, Sub(r)
+                           Ui.Click(r.btnGetPDF)
+                           Site.Supplier("control/" & prefix & "/referrals/" & guid & "/status", "Accepted")
+                           Ui.Answer("Save")
+                           Ui.Click(r.btnGetPDF)
+                           Ui.Click(r.btnClose)
+                       End Sub)
+
+        Assert.Equal({"There is currently no PDF document available for this referral.", "PDF downloaded successfully."}, Ui.Messages.Skip(Ui.Messages.Count - 2))
+        Dim content As String = File.ReadAllText(pdf)
+        Assert.StartsWith("%PDF", content)
+        Assert.Contains("(Patient: Mrs Jane Doe)", content)
+        Assert.Contains("(Referral " & guid & " \(" & prefix & "\))", content)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub StatusAndPdfNeedAReferralTheSupplierKnows()
+        Site.Start()
+        Dim main As New Main
+        main.Show()
+
+        Open(main, 1, Sub(r)
+                          Ui.Click(r.btnCheckStatus)
+                          Ui.Click(r.btnGetPDF)
+                          Ui.Click(r.btnClose)
+                      End Sub)
+        Open(main, 3, Sub(r)
+                          Ui.Click(r.btnGetPDF)
+                          Ui.Click(r.btnClose)
+                      End Sub)
+
+        Assert.Equal({"The referral has not yet been submitted.", "The referral has not yet been submitted.", "Referral CIN-0001 was not found."}, Ui.Messages)
+        main.Close()
+    End Sub
+
+    <Fact>
+    Public Sub StartRenewsAnEVonnectKeyWithinSevenDaysOfExpiry()
+        Site.Start()
+        Dim key As Func(Of String) = Function() CStr(Query("SELECT APIKey FROM dbo.NHSBranchData WHERE BranchID = 1 AND NHSSupplierID = 3").Rows(0)(0))
+        Dim before As String = key()
+
+        Site.Supplier("control/evonnect/expiry", Today.AddDays(8).ToString("yyyy-MM-dd"))
+        Dim unchanged As New Main
+        unchanged.Show()
+        Assert.Equal(before, key())
+        unchanged.Close()
+
+        Site.Supplier("control/evonnect/expiry", Today.AddDays(7).ToString("yyyy-MM-dd"))
+        Dim main As New Main
+        main.Show()
+        Assert.NotEqual(before, key())
+        Assert.Matches("^[A-Za-z0-9+/]+=*$", key())
+
+        ' The renewed key, read back as a referral reads it, is the one the supplier now accepts
+        Submitted(main, 3)
+        Assert.Equal(2, Ui.Messages.Count)
+        main.Close()
+    End Sub
+
 End Class
