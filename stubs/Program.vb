@@ -13,6 +13,7 @@ Module Program
 
         Call New TdsServer(CInt(settings("SqlPort")), settings("MariaDB")).Start()
         Call New SupplierServices(CInt(settings("SupplierPort")), settings).Start()
+        Call New PostCoderService(CInt(settings("PostCoderPort")), settings("PostCoderUsername"), settings("PostCoderPassword"), Path.Combine(AppContext.BaseDirectory, settings("PostCoderData"))).Start()
         Console.WriteLine("Stand-ins running")
         Thread.Sleep(Timeout.Infinite)
     End Sub

@@ -4,9 +4,9 @@
 ' header that supplier reads (api-key; EVonnect's in braces; Rego's Authorization) and, on the
 ' referral routes of a supplier that takes one, its Accept-Version. Posted referrals are kept in
 ' memory with a status: a new one is "Submitted", and its PDF, made from the posted JSON, exists
-' once the supplier has set it "Accepted". For the tests and the demo, POST /control/{prefix}/referrals/{id}/status (body: the
-' new status) acts as the supplier's own staff, and POST /control/evonnect/expiry (body: a date)
-' sets when the current EVonnect key expires.
+' once the supplier has set it "Accepted". For the tests and the demo, the supplier's own staff are
+' played by POST /control/{prefix}/referrals/{id}/status (body: the new status), and
+' POST /control/evonnect/expiry (body: a date) sets when the current EVonnect key expires.
 Imports System.Collections.Concurrent
 Imports System.IO
 Imports System.Net

@@ -6,6 +6,9 @@ INSERT INTO Branch (BranchID, InternalName, BranchName, ODSCode, Address1, Addre
 VALUES (1, 'Main Street', 'Main Street Opticians', 'FA123', '1 Main Street', 'Kingsmead', 'Northtown', 'Northshire', 'NT1 1AA', 'main@example.org', '01632 960001', '/tmp/NHSReferrals/Patients'),
        (2, 'High Street', 'High Street Opticians', 'FA456', '9 High Street', '', 'Southtown', 'Southshire', 'ST2 2BB', 'high@example.org', '01632 960002', '/tmp/NHSReferrals/Patients');
 
+-- Branch 1 looks up guardians' addresses with PostCoder (the password encrypted as the program reads it)
+UPDATE Branch SET PostcodeUsername = 'nhsdemo', PostcodePassword = '6SmnllFujfk=', PostcodeCalled = 'PostCoder' WHERE BranchID = 1;
+
 INSERT INTO Computer (ComputerName, TempFilePath) VALUES (@ComputerName, @CookieFolder), ('RECEPTION-PC', '');
 
 INSERT INTO UserAccount (UserAccountID, UserTitle, UserForename, UserSurname, GOCNumber)
