@@ -13,6 +13,11 @@ Public Module Site
     Public ReadOnly DetailsFile As String = Path.Combine(Root, "stubs", "NHSRef Connection Details.txt")
 
     Public Function Start() As String
+        ' Mono 6.8's HttpWebRequest awaits without ConfigureAwait(False), so a web call made on a
+        ' thread with the WinForms synchronization context can wait on itself until it times out
+        ' (seen with the PostCoder lookup). The tests' UI thread runs without that context.
+        WindowsFormsSynchronizationContext.AutoInstall = False
+        Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
         Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName
         File.WriteAllLines(Path.Combine(folder, "Config.txt"), {"1", Path.Combine(Root, "stubs", "LastPatient.txt"), "NHSReferrals.exe", "False"})
         File.Copy(DetailsFile, Path.Combine(folder, "NHSRef Connection Details.txt"))

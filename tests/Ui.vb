@@ -40,7 +40,7 @@ Public Class Ui
 
     ''' <summary>Throws what failed inside an answer, and fails when an answer was never used.</summary>
     Public Shared Sub Check()
-        If failure IsNot Nothing Then Throw New Exception("An answer to a dialog failed", failure)
+        If failure IsNot Nothing Then Throw New Exception("An answer to a dialog failed. Messages: " & String.Join(" | ", Messages), failure)
         Assert.True(answers.Count = 0, "A dialog the test expected never opened. Messages: " & String.Join(" | ", Messages))
     End Sub
 
