@@ -15,7 +15,8 @@ Public Module Site
     Public Function Start() As String
         ' Mono 6.8's HttpWebRequest awaits without ConfigureAwait(False), so a web call made on a
         ' thread with the WinForms synchronization context can wait on itself until it times out
-        ' (seen with the PostCoder lookup). The tests' UI thread runs without that context.
+        ' (seen with the PostCoder lookup). The tests' UI thread runs without that context, here and
+        ' in every answer to a dialog.
         WindowsFormsSynchronizationContext.AutoInstall = False
         Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
         Dim folder As String = Directory.CreateDirectory(Path.Combine(Path.GetTempPath(), Guid.NewGuid().ToString())).FullName

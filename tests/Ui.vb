@@ -106,6 +106,7 @@ Public Class Ui
         top.BeginInvoke(New MethodInvoker(
             Sub()
                 Try
+                    Threading.SynchronizationContext.SetSynchronizationContext(Nothing)
                     act(top)
                 Catch ex As Exception
                     failure = ex
