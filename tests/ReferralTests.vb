@@ -46,16 +46,6 @@ Public Class ReferralTests
         main.Close()
     End Sub
 
-    ''' <summary>Opens a referral from the Main window, as a double-click on its row does, and hands the form to act.</summary>
-    Private Shared Sub Open(main As Main, referralID As Integer, act As Action(Of Referral))
-        main.dtpDateFrom.Value = Today.AddDays(-60)
-        main.dtpDateTo.Value = Today
-        Dim row As Integer = main.dgvReferrals.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells("colNHSReferralID").Value) = referralID).Index
-        Ui.Answer(act)
-        Ui.DoubleClickCell(main.dgvReferrals, row, 0)
-        Ui.Check()
-    End Sub
-
     Private Shared Function Terms(r As Referral) As String()
         Return r.dgvClinicalTerms.Rows.Cast(Of DataGridViewRow)().Select(Function(t) CStr(t.Cells(0).Value)).ToArray()
     End Function

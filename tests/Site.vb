@@ -52,4 +52,14 @@ Public Module Site
         End Using
     End Function
 
+    ''' <summary>Opens a referral from the Main window, as a double-click on its row does, and hands the form to act.</summary>
+    Public Sub Open(main As Main, referralID As Integer, act As Action(Of Referral))
+        main.dtpDateFrom.Value = Today.AddDays(-60)
+        main.dtpDateTo.Value = Today
+        Dim row As Integer = main.dgvReferrals.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells("colNHSReferralID").Value) = referralID).Index
+        Ui.Answer(act)
+        Ui.DoubleClickCell(main.dgvReferrals, row, 0)
+        Ui.Check()
+    End Sub
+
 End Module

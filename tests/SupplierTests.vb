@@ -4,16 +4,6 @@ Public Class SupplierTests
 
     Private Const SubmitFailed As String = "An unexpected error occurred when attempting to submit a referral."
 
-    ''' <summary>Opens a referral from the Main window, as a double-click on its row does, and hands the form to act.</summary>
-    Private Shared Sub Open(main As Main, referralID As Integer, act As Action(Of Referral))
-        main.dtpDateFrom.Value = Today.AddDays(-60)
-        main.dtpDateTo.Value = Today
-        Dim row As Integer = main.dgvReferrals.Rows.Cast(Of DataGridViewRow)().First(Function(r) CInt(r.Cells("colNHSReferralID").Value) = referralID).Index
-        Ui.Answer(act)
-        Ui.DoubleClickCell(main.dgvReferrals, row, 0)
-        Ui.Check()
-    End Sub
-
     Private Shared Function Referral(id As Integer) As Data.DataRow
         Return Query("SELECT * FROM dbo.NHSReferral WHERE NHSReferralID = @p0", id).Rows(0)
     End Function
