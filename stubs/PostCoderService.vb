@@ -23,7 +23,7 @@ Public Class PostCoderService
         Me.port = port
         Me.username = username
         Me.password = password
-        addresses = File.ReadAllLines(dataFile).Where(Function(l) l.Contains("|")).Select(Function(l) l.Split("|"c)).ToArray()
+        addresses = File.ReadAllLines(dataFile).Where(Function(l) Not l.StartsWith("#") AndAlso l.Contains("|")).Select(Function(l) l.Split("|"c)).ToArray()
     End Sub
 
     Public Sub Start()
