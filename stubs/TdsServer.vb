@@ -157,7 +157,7 @@ Public Class TdsServer
         Catch ex As MySqlException
             connection = Nothing
             tokens.ErrorToken(18456, 14, "Login failed for user '" & user & "'. " & ex.Message)
-            tokens.Write(Done(&HFD, 2, 0))
+            tokens.Bytes(Done(&HFD, 2, 0))
             Return tokens.ToArray()
         End Try
 
@@ -169,7 +169,7 @@ Public Class TdsServer
         Dim name As String = "NHS Referrals SQL stand-in"
         tokens.Byte(&HAD) : tokens.Word(1 + 4 + 1 + name.Length * 2 + 4)
         tokens.Byte(1) : tokens.Bytes({&H74, 0, 0, 4}) : tokens.BVarChar(name) : tokens.Bytes({15, 0, 0, 0})
-        tokens.Write(Done(&HFD, 0, 0))
+        tokens.Bytes(Done(&HFD, 0, 0))
         Return tokens.ToArray()
     End Function
 
@@ -185,10 +185,10 @@ Public Class TdsServer
             Using command As New MySqlCommand(Translate(sql), connection)
                 WriteResults(tokens, command, &HFD)
             End Using
-            tokens.Write(Done(&HFD, 0, 0))
+            tokens.Bytes(Done(&HFD, 0, 0))
         Catch ex As Exception
             tokens.ErrorToken(If(TypeOf ex Is MySqlException, 50000 + CType(ex, MySqlException).Number, 50000), 1, ex.Message)
-            tokens.Write(Done(&HFD, 2, 0))
+            tokens.Bytes(Done(&HFD, 2, 0))
         End Try
         Return tokens.ToArray()
     End Function
@@ -227,10 +227,10 @@ Public Class TdsServer
                 WriteResults(tokens, command, &HFF)
             End Using
             tokens.Byte(&H79) : tokens.Int(0)
-            tokens.Write(Done(&HFE, 0, 0))
+            tokens.Bytes(Done(&HFE, 0, 0))
         Catch ex As Exception
             tokens.ErrorToken(If(TypeOf ex Is MySqlException, 50000 + CType(ex, MySqlException).Number, 50000), 1, ex.Message)
-            tokens.Write(Done(&HFE, 2, 0))
+            tokens.Bytes(Done(&HFE, 2, 0))
         End Try
         Return tokens.ToArray()
     End Function
@@ -299,9 +299,9 @@ Public Class TdsServer
                         Next
                         rows += 1
                     End While
-                    tokens.Write(Done(doneToken, &H11, rows))
+                    tokens.Bytes(Done(doneToken, &H11, rows))
                 ElseIf reader.RecordsAffected >= 0 Then
-                    tokens.Write(Done(doneToken, &H11, reader.RecordsAffected))
+                    tokens.Bytes(Done(doneToken, &H11, reader.RecordsAffected))
                 End If
             Loop While reader.NextResult()
         End Using
@@ -406,10 +406,6 @@ Public Class TdsServer
 
         Public Sub BVarChar(value As String)
             [Byte](value.Length) : Bytes(Encoding.Unicode.GetBytes(value))
-        End Sub
-
-        Public Sub Write(values As Byte())
-            Bytes(values)
         End Sub
 
         Public Sub EnvChange(type As Integer, newValue As String, oldValue As String)
