@@ -128,11 +128,16 @@ Public Class SupplierServices
         Dim referral As New StoredReferral With {.Prefix = prefix, .Json = JsonNode.Parse(body)}
         Dim id As String = Guid.NewGuid().ToString()
         referrals(id) = referral
-        Reply(context, 200, "application/json", Json(New JsonObject From {
+        Reply(context, 200, "application/json", ReferralAnswer(prefix, id, referral))
+    End Sub
+
+    ' A referral's ID (EVonnect's in braces), status and page, as submit and status answer them
+    Private Function ReferralAnswer(prefix As String, id As String, referral As StoredReferral) As Byte()
+        Return Json(New JsonObject From {
             {"referralID", If(prefix = "evonnect", "{" & id & "}", id)},
             {"referralStatus", referral.Status},
-            {"referralURL", BaseUrl & prefix & "/referrals/" & id & "/view"}}))
-    End Sub
+            {"referralURL", BaseUrl & prefix & "/referrals/" & id & "/view"}})
+    End Function
 
     Private Function Find(context As HttpListenerContext, prefix As String, id As String) As StoredReferral
         Dim referral As StoredReferral = Nothing
@@ -147,10 +152,7 @@ Public Class SupplierServices
         If prefix = "rego" Then
             Reply(context, 200, "application/json", Json(New JsonObject From {{"status", referral.Status}}))
         Else
-            Reply(context, 200, "application/json", Json(New JsonObject From {
-                {"referralID", If(prefix = "evonnect", "{" & id & "}", id)},
-                {"referralStatus", referral.Status},
-                {"referralURL", BaseUrl & prefix & "/referrals/" & id & "/view"}}))
+            Reply(context, 200, "application/json", ReferralAnswer(prefix, id, referral))
         End If
     End Sub
 
