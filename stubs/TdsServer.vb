@@ -187,8 +187,7 @@ Public Class TdsServer
             End Using
             tokens.Bytes(Done(&HFD, 0, 0))
         Catch ex As Exception
-            tokens.ErrorToken(If(TypeOf ex Is MySqlException, 50000 + CType(ex, MySqlException).Number, 50000), 1, ex.Message)
-            tokens.Bytes(Done(&HFD, 2, 0))
+            Failed(tokens, ex, &HFD)
         End Try
         Return tokens.ToArray()
     End Function
@@ -229,11 +228,16 @@ Public Class TdsServer
             tokens.Byte(&H79) : tokens.Int(0)
             tokens.Bytes(Done(&HFE, 0, 0))
         Catch ex As Exception
-            tokens.ErrorToken(If(TypeOf ex Is MySqlException, 50000 + CType(ex, MySqlException).Number, 50000), 1, ex.Message)
-            tokens.Bytes(Done(&HFE, 2, 0))
+            Failed(tokens, ex, &HFE)
         End Try
         Return tokens.ToArray()
     End Function
+
+    ' A MariaDB error goes back as a SQL Server error numbered above 50000, then a DONE with its error bit.
+    Private Shared Sub Failed(tokens As TokenWriter, ex As Exception, doneToken As Byte)
+        tokens.ErrorToken(If(TypeOf ex Is MySqlException, 50000 + CType(ex, MySqlException).Number, 50000), 1, ex.Message)
+        tokens.Bytes(Done(doneToken, 2, 0))
+    End Sub
 
     ' CALL with the procedure's own parameters in their declared order, each taking the value sent
     ' under its name. As on SQL Server, an unknown or a missing parameter is an error.
