@@ -4,6 +4,10 @@ Public Class SupplierTests
 
     Private Const SubmitFailed As String = "An unexpected error occurred when attempting to submit a referral."
 
+    ''' <summary>Each supplier's ID and the prefix of its routes on the supplier stand-in.</summary>
+    Public Shared ReadOnly Families As New TheoryData(Of Integer, String) From {
+        {1, "cinapsis"}, {2, "opera"}, {3, "evonnect"}, {4, "eyev"}, {5, "rego"}, {6, "optimed"}}
+
     Private Shared Function Referral(id As Integer) As Data.DataRow
         Return Query("SELECT * FROM dbo.NHSReferral WHERE NHSReferralID = @p0", id).Rows(0)
     End Function
@@ -26,12 +30,7 @@ Public Class SupplierTests
     End Function
 
     <Theory>
-    <InlineData(1, "cinapsis")>
-    <InlineData(2, "opera")>
-    <InlineData(3, "evonnect")>
-    <InlineData(4, "eyev")>
-    <InlineData(5, "rego")>
-    <InlineData(6, "optimed")>
+    <MemberData(NameOf(Families))>
     Public Sub SubmitSendsTheReferralAndRecordsTheAnswer(supplierID As Integer, prefix As String)
         Site.Start()
         Dim main As New Main
@@ -79,12 +78,7 @@ Public Class SupplierTests
     End Sub
 
     <Theory>
-    <InlineData(1, "cinapsis")>
-    <InlineData(2, "opera")>
-    <InlineData(3, "evonnect")>
-    <InlineData(4, "eyev")>
-    <InlineData(5, "rego")>
-    <InlineData(6, "optimed")>
+    <MemberData(NameOf(Families))>
     Public Sub CheckStatusShowsAndRecordsTheSupplierStatus(supplierID As Integer, prefix As String)
         Site.Start()
         Dim main As New Main
@@ -107,12 +101,7 @@ Public Class SupplierTests
     End Sub
 
     <Theory>
-    <InlineData(1, "cinapsis")>
-    <InlineData(2, "opera")>
-    <InlineData(3, "evonnect")>
-    <InlineData(4, "eyev")>
-    <InlineData(5, "rego")>
-    <InlineData(6, "optimed")>
+    <MemberData(NameOf(Families))>
     Public Sub PdfIsDownloadedIntoThePatientsFolderOnceTheSupplierHasOne(supplierID As Integer, prefix As String)
         Site.Start()
         Dim main As New Main
