@@ -221,7 +221,7 @@ Public Class Main
                         CDate(row.Item("ReferralDate")).ToString("dd-MMM-yyyy"),
                         (row.Item("UserTitle").ToString & " " &
                         row.Item("UserForename").ToString & " " &
-                        row.Item("UserSurname").ToString).TrimStart(" "c).Replace("  ", ""),
+                        row.Item("UserSurname").ToString).TrimStart(" "c).Replace("  ", " "),
                         row.Item("PatientIdentifier").ToString,
                         row.Item("Forename").ToString,
                         row.Item("Surname").ToString,

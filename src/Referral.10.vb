@@ -451,7 +451,7 @@ Partial Public Class Referral
         httpWReq.Headers.Add("Accept-Version", APIVersion)          'This will be the version number only
         httpWReq.Headers.Add("api-key", "{" & APIKey & "}")
 
-        If httpWReq.GetResponse.ContentLength > 0 Then
+        If httpWReq.GetResponse.ContentLength <> 0 Then
             Dim reader As New StreamReader(httpWReq.GetResponse.GetResponseStream())
             Dim response As String = reader.ReadToEnd()
 
@@ -569,10 +569,15 @@ Partial Public Class Referral
             If n = 0 Then Exit While
             bytesRead += n
             bytesToRead -= n
+            ' A full buffer is doubled, so a larger PDF is read to its end.
+            If bytesToRead = 0 Then
+                Array.Resize(byteReceived, byteReceived.Length * 2)
+                bytesToRead = byteReceived.Length - bytesRead
+            End If
         End While
 
         Dim fileStream As FileStream
-        fileStream = New FileStream(savePath, FileMode.OpenOrCreate, FileAccess.Write)
+        fileStream = New FileStream(savePath, FileMode.Create, FileAccess.Write)
         fileStream.Write(byteReceived, 0, bytesRead)
         strm.Close()
         fileStream.Close()
@@ -692,11 +697,20 @@ Partial Public Class Referral
         Dim json_obj As JObject = JObject.Parse(JSON)
         Dim retValue As String = ""
 
-        If JSON.Contains(propertyName) Then
+        If JSON.Contains(propertyName) AndAlso json_obj.SelectToken(propertyName) IsNot Nothing Then
             retValue = json_obj.SelectToken(propertyName).ToString
         End If
 
         Return retValue
+    End Function
+
+    ''' <summary>
+    ''' The text as it stands between the quotes of a JSON string: quotes, backslashes and control
+    ''' characters escaped.
+    ''' </summary>
+    Private Function JSONText(text As String) As String
+        Dim quoted As String = JsonConvert.ToString(text)
+        Return quoted.Substring(1, quoted.Length - 2)
     End Function
 
 #End Region
@@ -772,12 +786,12 @@ Partial Public Class Referral
         ' Get the Item's Bounds
         Dim rec As RectangleF = e.Bounds
         ' Create a String variable to hold each Item's Text
-        Dim ItemText As String = cmbRVAMeasure.GetItemText(cmbRVAMeasure.Items(e.Index))
+        Dim ItemText As String = If(e.Index < 0, "", cmbRVAMeasure.GetItemText(cmbRVAMeasure.Items(e.Index)))
         ' Create the Font for the Item's Text
         Dim thisFont As New Font("Microsoft Sans Serif", 8.25F, FontStyle.Regular)
 
         ' Fill each Item's Rectangle
-        e.Graphics.FillRectangle(New SolidBrush(Color.White), rec)
+        e.Graphics.FillRectangle(Brushes.White, rec)
         ' Draw each Item's Text 
         e.Graphics.DrawString(ItemText, thisFont, Brushes.Black, rec)
 
@@ -795,12 +809,12 @@ Partial Public Class Referral
         ' Get the Item's Bounds
         Dim rec As RectangleF = e.Bounds
         ' Create a String variable to hold each Item's Text
-        Dim ItemText As String = cmbLVAMeasure.GetItemText(cmbLVAMeasure.Items(e.Index))
+        Dim ItemText As String = If(e.Index < 0, "", cmbLVAMeasure.GetItemText(cmbLVAMeasure.Items(e.Index)))
         ' Create the Font for the Item's Text
         Dim thisFont As New Font("Microsoft Sans Serif", 8.25F, FontStyle.Regular)
 
         ' Fill each Item's Rectangle
-        e.Graphics.FillRectangle(New SolidBrush(Color.White), rec)
+        e.Graphics.FillRectangle(Brushes.White, rec)
         ' Draw each Item's Text 
         e.Graphics.DrawString(ItemText, thisFont, Brushes.Black, rec)
 
@@ -818,12 +832,12 @@ Partial Public Class Referral
         ' Get the Item's Bounds
         Dim rec As RectangleF = e.Bounds
         ' Create a String variable to hold each Item's Text
-        Dim ItemText As String = cmbFieldsInstrument.GetItemText(cmbFieldsInstrument.Items(e.Index))
+        Dim ItemText As String = If(e.Index < 0, "", cmbFieldsInstrument.GetItemText(cmbFieldsInstrument.Items(e.Index)))
         ' Create the Font for the Item's Text
         Dim thisFont As New Font("Microsoft Sans Serif", 8.25F, FontStyle.Regular)
 
         ' Fill each Item's Rectangle
-        e.Graphics.FillRectangle(New SolidBrush(Color.White), rec)
+        e.Graphics.FillRectangle(Brushes.White, rec)
         ' Draw each Item's Text 
         e.Graphics.DrawString(ItemText, thisFont, Brushes.Black, rec)
 

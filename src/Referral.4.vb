@@ -390,7 +390,7 @@ Partial Public Class Referral
                 ' Disc appearance is taken from the notes only if the box is blank. The text after
                 ' the first "Disc Appearance:" is kept up to the first Environment.NewLine. For
                 ' example, "Disc Appearance: pink, healthy" followed by a line break gives "pink,
-                ' healthy". With no line break after the marker, the box stays blank.
+                ' healthy". With no line break after the marker, the rest of the notes is kept.
                 If txtRDiscAppearance.Text.Replace(" ", "") = "" Then
                     Dim tempAINotes As String = ""
                     If CStr(pressureDataTable.Rows(0).Item("RightNotes")).Contains("Disc Appearance:") Then
@@ -405,6 +405,7 @@ Partial Public Class Referral
 
                             Dim p1 As Integer = textToSearch.IndexOf(sSearchSecond)
                             Dim p2 As Integer = textToSearch.IndexOf(sSearchEnd)
+                            If p2 = -1 Then p2 = textToSearch.Length
 
                             If p1 > -1 AndAlso p2 > -1 Then
                                 tempAINotes = Mid(textToSearch, p1 + sSearchSecond.Length + 1, p2 - p1 - sSearchSecond.Length)
@@ -433,6 +434,7 @@ Partial Public Class Referral
 
                             Dim p1 As Integer = textToSearch.IndexOf(sSearchSecond)
                             Dim p2 As Integer = textToSearch.IndexOf(sSearchEnd)
+                            If p2 = -1 Then p2 = textToSearch.Length
 
                             If p1 > -1 AndAlso p2 > -1 Then
                                 tempAINotes = Mid(textToSearch, p1 + sSearchSecond.Length + 1, p2 - p1 - sSearchSecond.Length)

@@ -541,9 +541,16 @@ Partial Public Class Referral
     End Sub
 
     ''' <summary>
-    ''' There is no check here; mandatory fields are assumed to have been validated already.
+    ''' The referral date and date of birth are checked first: SaveReferral cannot save without
+    ''' them, and its failure would close the form with the entries unsaved.
     ''' </summary>
     Private Sub btnSave_Click(sender As Object, e As EventArgs) Handles btnSave.Click
-        SaveReferral()
+        If SaveDatesValid() Then SaveReferral()
     End Sub
+
+    Private Function SaveDatesValid() As Boolean
+        If IsDate(txtReferralDate.Text) And IsDate(txtDOB.Text) Then Return True
+        MessageBox.Show("Please enter a valid referral date and date of birth.", "Invalid Date", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Return False
+    End Function
 End Class

@@ -11,12 +11,13 @@ Partial Public Class Referral
     ''' <summary>
     ''' Confirms with the user, makes sure a supplier is chosen, and saves pending changes. It then
     ''' builds the referral JSON from the form, posts it to the chosen supplier, records the result
-    ''' and opens the referral page. dateOfBirth is always sent, so txtDOB must hold a date. A CDate
-    ''' failure, like any other exception, ends in the Catch, which shows the message and closes the
-    ''' form.
+    ''' and opens the referral page. dateOfBirth is always sent, so the referral date and txtDOB are
+    ''' checked first, as Save checks them. Any exception ends in the Catch, which shows the message
+    ''' and closes the form.
     ''' </summary>
     Private Sub btnSubmit_Click(sender As Object, e As EventArgs) Handles btnSubmit.Click
         Try
+            If Not SaveDatesValid() Then Exit Sub
             If MessageBox.Show("Are you sure you are ready to submit this referral?", "Submit Referral", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
                 'check if an ERS supplier has been selected
                 If cmbSupplier.SelectedIndex < 1 Then
@@ -38,6 +39,7 @@ Partial Public Class Referral
                     Else
                         ' Cancelling the supplier dialog abandons the submit without sending
                         ' anything.
+                        suppliersForm.Dispose()
                         Exit Sub
                     End If
                     suppliersForm.Dispose()
@@ -156,13 +158,14 @@ Partial Public Class Referral
                 End If
                 'split LCD and RCD ratios into numerators and denominators
                 Dim LCDRatioNumerator As Integer = -1
-                Dim LCDRatioDenominator As Integer = -1
+                Dim LCDRatioDenominator As String = "-1"
                 Dim RCDRatioNumerator As Integer = -1
-                Dim RCDRatioDenominator As Integer = -1
+                Dim RCDRatioDenominator As String = "-1"
                 Dim cdRatio() As String
 
-                ' A ratio such as "0.4" is split at the decimal point into 0 and 4, and joined
-                ' again as 0.4 when the JSON is written. A whole number like "1" gives only one
+                ' A ratio such as "0.05" is split at the decimal point into 0 and "05", and joined
+                ' again as 0.05 when the JSON is written; the part after the point is kept as text
+                ' so that its leading zeros stay. A whole number like "1" gives only one
                 ' part, so the -1 markers stay and no cdRatio is sent.
                 If IsNumeric(cmbLCDRatio.Text) Then
                     cdRatio = cmbLCDRatio.Text.Split(".")
@@ -218,12 +221,12 @@ Partial Public Class Referral
                 Dim title As String = ""
                 ' The message is built as text. Each member ends with a comma and "\n\t" so that
                 ' optional members can be skipped freely. The dangling commas this leaves before a
-                ' closer are removed near the end. Values are inserted exactly as typed.
+                ' closer are removed near the end. Text values are escaped through JSONText.
                 Dim JSONorig As String = "{" & vbLf & vbTab
                 Dim JSON() As Byte
 
                 'urgent flag
-                If urgency <> "" Then JSONorig &= """urgent"" : """ & urgency & """," & vbLf & vbTab
+                If urgency <> "" Then JSONorig &= """urgent"" : """ & JSONText(urgency) & """," & vbLf & vbTab
 
                 'add date of sight test (equivalent to examDate)
                 If IsDate(txtExamDate.Text) Then JSONorig &= """dateOfSightTest"" : """ & CDate(txtExamDate.Text).ToString("yyyy-MM-dd") & """," & vbLf & vbTab
@@ -237,7 +240,7 @@ Partial Public Class Referral
 
 
                 'insert NHS Number if it exists
-                If txtNHSNumber.Text.Replace(" ", "") <> "" Then JSONorig &= """NHSNumber"" : """ & txtNHSNumber.Text & """," & vbLf & vbTab
+                If txtNHSNumber.Text.Replace(" ", "") <> "" Then JSONorig &= """NHSNumber"" : """ & JSONText(txtNHSNumber.Text) & """," & vbLf & vbTab
 
                 'add patient name details
                 JSONorig &= """name"" : {" & vbLf & vbTab
@@ -248,11 +251,11 @@ Partial Public Class Referral
                 ' spaces. "Mrs", "Ann" and "Lee" give "Mrs Ann Lee". The guardian, referrer and GP
                 ' names below follow the same pattern.
                 If txtTitle.Text.Replace(" ", "") <> "" Then
-                    JSONorig &= """prefix"" : """ & txtTitle.Text & """," & vbLf & vbTab
+                    JSONorig &= """prefix"" : """ & JSONText(txtTitle.Text) & """," & vbLf & vbTab
                     title = txtTitle.Text
                 End If
                 If txtForename.Text.Replace(" ", "") <> "" Then
-                    JSONorig &= """given"" : """ & txtForename.Text & """," & vbLf & vbTab
+                    JSONorig &= """given"" : """ & JSONText(txtForename.Text) & """," & vbLf & vbTab
                     If title = "" Then
                         title = txtForename.Text
                     Else
@@ -262,7 +265,7 @@ Partial Public Class Referral
 
                 'surname
                 If txtSurname.Text.Replace(" ", "") <> "" Then
-                    JSONorig &= """family"" : """ & txtSurname.Text & """," & vbLf & vbTab
+                    JSONorig &= """family"" : """ & JSONText(txtSurname.Text) & """," & vbLf & vbTab
                     If title = "" Then
                         title = txtSurname.Text
                     Else
@@ -271,7 +274,7 @@ Partial Public Class Referral
                 End If
 
                 'add full name
-                If title <> "" Then JSONorig &= """fullName"" : """ & title & """" & vbLf & vbTab
+                If title <> "" Then JSONorig &= """fullName"" : """ & JSONText(title) & """" & vbLf & vbTab
                 'end of patient name details
                 JSONorig &= "}," & vbLf & vbTab
 
@@ -295,26 +298,26 @@ Partial Public Class Referral
 
                 'add lines of address
                 JSONorig &= """line"" : [" & vbLf & vbTab
-                If txtAddress1.Text.Replace(" ", "") <> "" Then JSONorig &= """" & txtAddress1.Text & """," & vbLf & vbTab
-                If txtAddress2.Text.Replace(" ", "") <> "" Then JSONorig &= """" & txtAddress2.Text & """," & vbLf & vbTab
-                If txtAddress3.Text.Replace(" ", "") <> "" Then JSONorig &= """" & txtAddress3.Text & """," & vbLf & vbTab
-                If txtAddress4.Text.Replace(" ", "") <> "" Then JSONorig &= """" & txtAddress4.Text & """," & vbLf & vbTab
-                If txtAddress5.Text.Replace(" ", "") <> "" Then JSONorig &= """" & txtAddress5.Text & """," & vbLf & vbTab
+                If txtAddress1.Text.Replace(" ", "") <> "" Then JSONorig &= """" & JSONText(txtAddress1.Text) & """," & vbLf & vbTab
+                If txtAddress2.Text.Replace(" ", "") <> "" Then JSONorig &= """" & JSONText(txtAddress2.Text) & """," & vbLf & vbTab
+                If txtAddress3.Text.Replace(" ", "") <> "" Then JSONorig &= """" & JSONText(txtAddress3.Text) & """," & vbLf & vbTab
+                If txtAddress4.Text.Replace(" ", "") <> "" Then JSONorig &= """" & JSONText(txtAddress4.Text) & """," & vbLf & vbTab
+                If txtAddress5.Text.Replace(" ", "") <> "" Then JSONorig &= """" & JSONText(txtAddress5.Text) & """," & vbLf & vbTab
                 JSONorig &= "]," & vbLf & vbTab
 
                 'add postcode
-                If txtPostcode.Text.Replace(" ", "") <> "" Then JSONorig &= """postcode"" : """ & txtPostcode.Text & """" & vbLf & vbTab
+                If txtPostcode.Text.Replace(" ", "") <> "" Then JSONorig &= """postcode"" : """ & JSONText(txtPostcode.Text) & """" & vbLf & vbTab
                 JSONorig &= "}," & vbLf & vbTab
 
 
                 'add a contact number
-                If phone.Replace(" ", "") <> "" Then JSONorig &= """telephone"" : """ & phone & """," & vbLf & vbTab
+                If phone.Replace(" ", "") <> "" Then JSONorig &= """telephone"" : """ & JSONText(phone) & """," & vbLf & vbTab
 
                 'add mobile phone number
-                If txtMobile.Text.Replace(" ", "") <> "" Then JSONorig &= """mobile"" : """ & txtMobile.Text & """," & vbLf & vbTab
+                If txtMobile.Text.Replace(" ", "") <> "" Then JSONorig &= """mobile"" : """ & JSONText(txtMobile.Text) & """," & vbLf & vbTab
 
                 'add email address
-                If txtEmail.Text.Replace(" ", "") <> "" Then JSONorig &= """email"" : """ & txtEmail.Text & """," & vbLf & vbTab
+                If txtEmail.Text.Replace(" ", "") <> "" Then JSONorig &= """email"" : """ & JSONText(txtEmail.Text) & """," & vbLf & vbTab
 
                 'add dateOfBirth and end of patient node
                 JSONorig &= """dateOfBirth"" : """ & CDate(txtDOB.Text).ToString("yyyy-MM-dd") & """" & vbLf & vbTab
@@ -322,7 +325,7 @@ Partial Public Class Referral
 
 
                 'add reason for referral if it exists
-                If txtReason.Text.Replace(" ", "") <> "" Then JSONorig &= """reasonForReferral"" : """ & txtReason.Text.Replace(vbLf, " ").Replace(vbCr, " ").Replace(Environment.NewLine, " ") & """," & vbLf & vbTab
+                If txtReason.Text.Replace(" ", "") <> "" Then JSONorig &= """reasonForReferral"" : """ & JSONText(txtReason.Text.Replace(vbLf, " ").Replace(vbCr, " ").Replace(Environment.NewLine, " ")) & """," & vbLf & vbTab
 
                 'add details of guardian if applicable
                 If txtGuardianForename.Text.Replace(" ", "") <> "" Or txtGuardianSurname.Text.Replace(" ", "") <> "" Then
@@ -336,11 +339,11 @@ Partial Public Class Referral
                     'title and forename
                     title = ""
                     If txtGuardianTitle.Text.Replace(" ", "") <> "" Then
-                        JSONorig &= """prefix"" : """ & txtGuardianTitle.Text & """," & vbLf & vbTab
+                        JSONorig &= """prefix"" : """ & JSONText(txtGuardianTitle.Text) & """," & vbLf & vbTab
                         title = txtGuardianTitle.Text
                     End If
                     If txtGuardianForename.Text.Replace(" ", "") <> "" Then
-                        JSONorig &= """given"" : """ & txtGuardianForename.Text & """," & vbLf & vbTab
+                        JSONorig &= """given"" : """ & JSONText(txtGuardianForename.Text) & """," & vbLf & vbTab
                         If title = "" Then
                             title = txtGuardianForename.Text
                         Else
@@ -350,7 +353,7 @@ Partial Public Class Referral
 
                     'surname
                     If txtGuardianSurname.Text.Replace(" ", "") <> "" Then
-                        JSONorig &= """family"" : """ & txtGuardianSurname.Text & """," & vbLf & vbTab
+                        JSONorig &= """family"" : """ & JSONText(txtGuardianSurname.Text) & """," & vbLf & vbTab
                         If title = "" Then
                             title = txtGuardianSurname.Text
                         Else
@@ -359,7 +362,7 @@ Partial Public Class Referral
                     End If
 
                     'add full name
-                    If title <> "" Then JSONorig &= """fullName"" : """ & title & """" & vbLf & vbTab
+                    If title <> "" Then JSONorig &= """fullName"" : """ & JSONText(title) & """" & vbLf & vbTab
                     'end of guardian name block
                     JSONorig &= "}," & vbLf & vbTab
 
@@ -368,14 +371,14 @@ Partial Public Class Referral
 
                     'add lines of address
                     JSONorig &= """line"" : [" & vbLf & vbTab
-                    If txtGuardianAddress1.Text.Replace(" ", "") <> "" Then JSONorig &= """" & txtGuardianAddress1.Text & """," & vbLf & vbTab
-                    If txtGuardianAddress2.Text.Replace(" ", "") <> "" Then JSONorig &= """" & txtGuardianAddress2.Text & """," & vbLf & vbTab
-                    If txtGuardianAddress3.Text.Replace(" ", "") <> "" Then JSONorig &= """" & txtGuardianAddress3.Text & """," & vbLf & vbTab
-                    If txtGuardianAddress4.Text.Replace(" ", "") <> "" Then JSONorig &= """" & txtGuardianAddress4.Text & """," & vbLf & vbTab
+                    If txtGuardianAddress1.Text.Replace(" ", "") <> "" Then JSONorig &= """" & JSONText(txtGuardianAddress1.Text) & """," & vbLf & vbTab
+                    If txtGuardianAddress2.Text.Replace(" ", "") <> "" Then JSONorig &= """" & JSONText(txtGuardianAddress2.Text) & """," & vbLf & vbTab
+                    If txtGuardianAddress3.Text.Replace(" ", "") <> "" Then JSONorig &= """" & JSONText(txtGuardianAddress3.Text) & """," & vbLf & vbTab
+                    If txtGuardianAddress4.Text.Replace(" ", "") <> "" Then JSONorig &= """" & JSONText(txtGuardianAddress4.Text) & """," & vbLf & vbTab
                     JSONorig &= "]," & vbLf & vbTab
 
                     'add postcode
-                    If txtGuardianPostcode.Text.Replace(" ", "") <> "" Then JSONorig &= """postcode"" : """ & txtGuardianPostcode.Text & """" & vbLf & vbTab
+                    If txtGuardianPostcode.Text.Replace(" ", "") <> "" Then JSONorig &= """postcode"" : """ & JSONText(txtGuardianPostcode.Text) & """" & vbLf & vbTab
 
                     'end of address block
                     JSONorig &= "}," & vbLf & vbTab
@@ -390,17 +393,17 @@ Partial Public Class Referral
                 JSONorig &= """referrer"" : {" & vbLf & vbTab
                 JSONorig &= """registrantType"" : ""GOCRegistrant""," & vbLf & vbTab
                 ' The registrant number is always sent, even when blank.
-                JSONorig &= """registrantNumber"" : """ & txtGOCNumber.Text & """," & vbLf & vbTab
+                JSONorig &= """registrantNumber"" : """ & JSONText(txtGOCNumber.Text) & """," & vbLf & vbTab
                 JSONorig &= """name"" : {" & vbLf & vbTab
 
                 'title and forename
                 title = ""
                 If txtOptomTitle.Text.Replace(" ", "") <> "" Then
-                    JSONorig &= """prefix"" : """ & txtOptomTitle.Text & """," & vbLf & vbTab
+                    JSONorig &= """prefix"" : """ & JSONText(txtOptomTitle.Text) & """," & vbLf & vbTab
                     title = txtOptomTitle.Text
                 End If
                 If txtOptomForename.Text.Replace(" ", "") <> "" Then
-                    JSONorig &= """given"" : """ & txtOptomForename.Text & """," & vbLf & vbTab
+                    JSONorig &= """given"" : """ & JSONText(txtOptomForename.Text) & """," & vbLf & vbTab
                     If title = "" Then
                         title = txtOptomForename.Text
                     Else
@@ -410,7 +413,7 @@ Partial Public Class Referral
 
                 'surname
                 If txtOptomSurname.Text.Replace(" ", "") <> "" Then
-                    JSONorig &= """family"" : """ & txtOptomSurname.Text & """," & vbLf & vbTab
+                    JSONorig &= """family"" : """ & JSONText(txtOptomSurname.Text) & """," & vbLf & vbTab
                     If title = "" Then
                         title = txtOptomSurname.Text
                     Else
@@ -419,36 +422,36 @@ Partial Public Class Referral
                 End If
 
                 'add full name
-                If title <> "" Then JSONorig &= """fullName"" : """ & title & """" & vbLf & vbTab
+                If title <> "" Then JSONorig &= """fullName"" : """ & JSONText(title) & """" & vbLf & vbTab
                 'end of optom name block
                 JSONorig &= "}," & vbLf & vbTab
                 'add details of referring branch/practice branch
                 JSONorig &= """practice"" : {" & vbLf & vbTab
                 ' The branch ODS code is always sent. The other branch fields are left out when
                 ' empty.
-                JSONorig &= """ODSCode"" : """ & ODSCode & """," & vbLf & vbTab
-                If branchName <> "" Then JSONorig &= """name"" : """ & branchName & """," & vbLf & vbTab
+                JSONorig &= """ODSCode"" : """ & JSONText(ODSCode) & """," & vbLf & vbTab
+                If branchName <> "" Then JSONorig &= """name"" : """ & JSONText(branchName) & """," & vbLf & vbTab
                 'add referring branch address fields
                 JSONorig &= """address"" : {" & vbLf & vbTab
 
                 'add lines of address
                 JSONorig &= """line"" : [" & vbLf & vbTab
-                If branchAddress1.Replace(" ", "") <> "" Then JSONorig &= """" & branchAddress1 & """," & vbLf & vbTab
-                If branchAddress2.Replace(" ", "") <> "" Then JSONorig &= """" & branchAddress2 & """," & vbLf & vbTab
-                If branchAddress3.Replace(" ", "") <> "" Then JSONorig &= """" & branchAddress3 & """," & vbLf & vbTab
-                If branchAddress4.Replace(" ", "") <> "" Then JSONorig &= """" & branchAddress4 & """," & vbLf & vbTab
+                If branchAddress1.Replace(" ", "") <> "" Then JSONorig &= """" & JSONText(branchAddress1) & """," & vbLf & vbTab
+                If branchAddress2.Replace(" ", "") <> "" Then JSONorig &= """" & JSONText(branchAddress2) & """," & vbLf & vbTab
+                If branchAddress3.Replace(" ", "") <> "" Then JSONorig &= """" & JSONText(branchAddress3) & """," & vbLf & vbTab
+                If branchAddress4.Replace(" ", "") <> "" Then JSONorig &= """" & JSONText(branchAddress4) & """," & vbLf & vbTab
                 JSONorig &= "]," & vbLf & vbTab
 
                 'add postcode
-                If branchPostcode <> "" Then JSONorig &= """postcode"" : """ & branchPostcode & """" & vbLf & vbTab
+                If branchPostcode <> "" Then JSONorig &= """postcode"" : """ & JSONText(branchPostcode) & """" & vbLf & vbTab
 
                 'end of branch address block
                 JSONorig &= "}," & vbLf & vbTab
 
                 'add Branch contact details
-                If branchEmail <> "" Then JSONorig &= """email"" : """ & branchEmail & """," & vbLf & vbTab
+                If branchEmail <> "" Then JSONorig &= """email"" : """ & JSONText(branchEmail) & """," & vbLf & vbTab
 
-                If branchPhone <> "" Then JSONorig &= """telephone"" : """ & branchPhone & """" & vbLf & vbTab
+                If branchPhone <> "" Then JSONorig &= """telephone"" : """ & JSONText(branchPhone) & """" & vbLf & vbTab
 
 
                 'end of Referring Branch info block
@@ -465,11 +468,11 @@ Partial Public Class Referral
                 'title and forename
                 title = ""
                 If txtGPTitle.Text.Replace(" ", "") <> "" Then
-                    JSONorig &= """prefix"" : """ & txtGPTitle.Text & """," & vbLf & vbTab
+                    JSONorig &= """prefix"" : """ & JSONText(txtGPTitle.Text) & """," & vbLf & vbTab
                     title = txtGPTitle.Text
                 End If
                 If txtGPForename.Text.Replace(" ", "") <> "" Then
-                    JSONorig &= """given"" : """ & txtGPForename.Text & """," & vbLf & vbTab
+                    JSONorig &= """given"" : """ & JSONText(txtGPForename.Text) & """," & vbLf & vbTab
                     If title = "" Then
                         title = txtGPForename.Text
                     Else
@@ -479,7 +482,7 @@ Partial Public Class Referral
 
                 'surname
                 If txtGPSurname.Text.Replace(" ", "") <> "" Then
-                    JSONorig &= """family"" : """ & txtGPSurname.Text & """," & vbLf & vbTab
+                    JSONorig &= """family"" : """ & JSONText(txtGPSurname.Text) & """," & vbLf & vbTab
                     If title = "" Then
                         title = txtGPSurname.Text
                     Else
@@ -488,34 +491,34 @@ Partial Public Class Referral
                 End If
 
                 'add full name
-                If title <> "" Then JSONorig &= """fullName"" : """ & title & """" & vbLf & vbTab
+                If title <> "" Then JSONorig &= """fullName"" : """ & JSONText(title) & """" & vbLf & vbTab
                 'end of GP name block
                 JSONorig &= "}," & vbLf & vbTab
 
                 'add details of GP practice
                 JSONorig &= """practice"" : {" & vbLf & vbTab
                 ' The GP ODS code is always sent, even when blank.
-                JSONorig &= """ODSCode"" : """ & txtGPODSCode.Text & """," & vbLf & vbTab
-                If txtGPPractice.Text.Replace(" ", "") <> "" Then JSONorig &= """name"" : """ & txtGPPractice.Text & """," & vbLf & vbTab
+                JSONorig &= """ODSCode"" : """ & JSONText(txtGPODSCode.Text) & """," & vbLf & vbTab
+                If txtGPPractice.Text.Replace(" ", "") <> "" Then JSONorig &= """name"" : """ & JSONText(txtGPPractice.Text) & """," & vbLf & vbTab
                 'add GP address fields
                 JSONorig &= """address"" : {" & vbLf & vbTab
                 'add lines of address
                 JSONorig &= """line"" : [" & vbLf & vbTab
-                If txtGPAddress1.Text.Replace(" ", "") <> "" Then JSONorig &= """" & txtGPAddress1.Text & """," & vbLf & vbTab
-                If txtGPAddress2.Text.Replace(" ", "") <> "" Then JSONorig &= """" & txtGPAddress2.Text & """," & vbLf & vbTab
-                If txtGPAddress3.Text.Replace(" ", "") <> "" Then JSONorig &= """" & txtGPAddress3.Text & """," & vbLf & vbTab
-                If txtGPAddress4.Text.Replace(" ", "") <> "" Then JSONorig &= """" & txtGPAddress4.Text & """," & vbLf & vbTab
+                If txtGPAddress1.Text.Replace(" ", "") <> "" Then JSONorig &= """" & JSONText(txtGPAddress1.Text) & """," & vbLf & vbTab
+                If txtGPAddress2.Text.Replace(" ", "") <> "" Then JSONorig &= """" & JSONText(txtGPAddress2.Text) & """," & vbLf & vbTab
+                If txtGPAddress3.Text.Replace(" ", "") <> "" Then JSONorig &= """" & JSONText(txtGPAddress3.Text) & """," & vbLf & vbTab
+                If txtGPAddress4.Text.Replace(" ", "") <> "" Then JSONorig &= """" & JSONText(txtGPAddress4.Text) & """," & vbLf & vbTab
                 JSONorig &= "]," & vbLf & vbTab
 
                 'add postcode
-                If txtGPPostcode.Text.Replace(" ", "") <> "" Then JSONorig &= """postcode"" : """ & txtGPPostcode.Text & """" & vbLf & vbTab
+                If txtGPPostcode.Text.Replace(" ", "") <> "" Then JSONorig &= """postcode"" : """ & JSONText(txtGPPostcode.Text) & """" & vbLf & vbTab
 
                 'end of address block
                 JSONorig &= "}," & vbLf & vbTab
 
                 'add GP practice contact details
-                If txtGPEmail.Text.Replace(" ", "") <> "" Then JSONorig &= """email"" : """ & txtGPEmail.Text & """," & vbLf & vbTab
-                If txtGPPhone.Text.Replace(" ", "") <> "" Then JSONorig &= """telephone"" : """ & txtGPPhone.Text & """" & vbLf & vbTab
+                If txtGPEmail.Text.Replace(" ", "") <> "" Then JSONorig &= """email"" : """ & JSONText(txtGPEmail.Text) & """," & vbLf & vbTab
+                If txtGPPhone.Text.Replace(" ", "") <> "" Then JSONorig &= """telephone"" : """ & JSONText(txtGPPhone.Text) & """" & vbLf & vbTab
 
                 'end of GP practice block
                 JSONorig &= "}," & vbLf & vbTab
@@ -524,22 +527,22 @@ Partial Public Class Referral
                 JSONorig &= "}," & vbLf & vbTab
 
                 'add details about the referral (reason for deferral & referral to)
-                If GPAction <> "" Then JSONorig &= """GPAction"" : """ & GPAction & """," & vbLf & vbTab
+                If GPAction <> "" Then JSONorig &= """GPAction"" : """ & JSONText(GPAction) & """," & vbLf & vbTab
 
                 'add the rest of the data
                 JSONorig &= """referTo"" : {" & vbLf & vbTab
 
                 'populate referTo data if known
-                If referTo <> "" Then JSONorig &= """adultClinic"" : """ & referTo & """," & vbLf & vbTab
+                If referTo <> "" Then JSONorig &= """adultClinic"" : """ & JSONText(referTo) & """," & vbLf & vbTab
 
                 'add specialist address details
                 If txtSpecialistAddress1.Text.Replace(" ", "") <> "" And txtSpecialistPostcode.Text.Replace(" ", "") <> "" Then
-                    Dim specialistAddress As String = """" & txtSpecialistAddress1.Text & """"
-                    If txtSpecialistAddress2.Text.Replace(" ", "") <> "" Then specialistAddress &= ",""" & txtSpecialistAddress2.Text & """"
-                    If txtSpecialistAddress3.Text.Replace(" ", "") <> "" Then specialistAddress &= ",""" & txtSpecialistAddress3.Text & """"
-                    If txtSpecialistAddress4.Text.Replace(" ", "") <> "" Then specialistAddress &= ",""" & txtSpecialistAddress4.Text & """"
+                    Dim specialistAddress As String = """" & JSONText(txtSpecialistAddress1.Text) & """"
+                    If txtSpecialistAddress2.Text.Replace(" ", "") <> "" Then specialistAddress &= ",""" & JSONText(txtSpecialistAddress2.Text) & """"
+                    If txtSpecialistAddress3.Text.Replace(" ", "") <> "" Then specialistAddress &= ",""" & JSONText(txtSpecialistAddress3.Text) & """"
+                    If txtSpecialistAddress4.Text.Replace(" ", "") <> "" Then specialistAddress &= ",""" & JSONText(txtSpecialistAddress4.Text) & """"
                     JSONorig &= """specialistAddress"" : {""line"" : [" & specialistAddress & "]," & vbLf & vbTab
-                    JSONorig &= """postcode"" : """ & txtSpecialistPostcode.Text & """" & vbLf & vbTab
+                    JSONorig &= """postcode"" : """ & JSONText(txtSpecialistPostcode.Text) & """" & vbLf & vbTab
                     JSONorig &= "}," & vbLf & vbTab
                 End If
 
@@ -552,7 +555,7 @@ Partial Public Class Referral
                     JSONorig &= """clinicalTerms"" : [" & vbLf & vbTab
                     'add each clinical term...
                     For Each dr As DataGridViewRow In dgvClinicalTerms.Rows
-                        JSONorig &= """" & dr.Cells(0).Value.ToString & """," & vbLf & vbTab
+                        JSONorig &= """" & JSONText(dr.Cells(0).Value.ToString) & """," & vbLf & vbTab
                     Next
                     JSONorig &= "]," & vbLf & vbTab
                 End If
@@ -602,15 +605,15 @@ Partial Public Class Referral
                     JSONorig &= "}," & vbLf & vbTab
                 End If
 
-                If txtLVA.Text.Replace(" ", "") <> "" Then JSONorig &= """VA"" : """ & txtLVA.Text & """," & vbLf & vbTab
-                If cmbLVAMeasure.Text.Replace(" ", "") <> "" Then JSONorig &= """VAMeasure"" : """ & cmbLVAMeasure.Text & """," & vbLf & vbTab
-                If txtLPinhole.Text.Replace(" ", "") <> "" Then JSONorig &= """pinhole"" : """ & txtLPinhole.Text & """," & vbLf & vbTab
+                If txtLVA.Text.Replace(" ", "") <> "" Then JSONorig &= """VA"" : """ & JSONText(txtLVA.Text) & """," & vbLf & vbTab
+                If cmbLVAMeasure.Text.Replace(" ", "") <> "" Then JSONorig &= """VAMeasure"" : """ & JSONText(cmbLVAMeasure.Text) & """," & vbLf & vbTab
+                If txtLPinhole.Text.Replace(" ", "") <> "" Then JSONorig &= """pinhole"" : """ & JSONText(txtLPinhole.Text) & """," & vbLf & vbTab
                 ' The add goes out as a number only when non-zero.
                 If LAdd <> 0 Then JSONorig &= """add"" : " & CStr(LAdd).Replace(".00", "") & "," & vbLf & vbTab
-                If txtLNVA.Text.Replace(" ", "") <> "" Then JSONorig &= """nearVision"" : """ & txtLNVA.Text & """," & vbLf & vbTab
-                If txtPreviousLVA.Text <> "" Then JSONorig &= """previousCorrectedVA"" : """ & txtPreviousLVA.Text & """," & vbLf & vbTab
+                If txtLNVA.Text.Replace(" ", "") <> "" Then JSONorig &= """nearVision"" : """ & JSONText(txtLNVA.Text) & """," & vbLf & vbTab
+                If txtPreviousLVA.Text <> "" Then JSONorig &= """previousCorrectedVA"" : """ & JSONText(txtPreviousLVA.Text) & """," & vbLf & vbTab
                 If IsDate(txtPreviousLVADate.Text) Then JSONorig &= """previousCorrectedVADate"" : """ & CDate(txtPreviousLVADate.Text).ToString("yyyy-MM-dd") & """," & vbLf & vbTab
-                If txtLVision.Text.Replace(" ", "") <> "" Then JSONorig &= """unaidedVision"" : """ & txtLVision.Text & """," & vbLf & vbTab
+                If txtLVision.Text.Replace(" ", "") <> "" Then JSONorig &= """unaidedVision"" : """ & JSONText(txtLVision.Text) & """," & vbLf & vbTab
 
                 'end of left refraction block
                 JSONorig &= "}," & vbLf & vbTab
@@ -651,14 +654,14 @@ Partial Public Class Referral
                     JSONorig &= "}," & vbLf & vbTab
                 End If
 
-                If txtRVA.Text.Replace(" ", "") <> "" Then JSONorig &= """VA"" : """ & txtRVA.Text & """," & vbLf & vbTab
-                If cmbRVAMeasure.Text.Replace(" ", "") <> "" Then JSONorig &= """VAMeasure"" : """ & cmbRVAMeasure.Text & """," & vbLf & vbTab
-                If txtRPinhole.Text.Replace(" ", "") <> "" Then JSONorig &= """pinhole"" : """ & txtRPinhole.Text & """," & vbLf & vbTab
+                If txtRVA.Text.Replace(" ", "") <> "" Then JSONorig &= """VA"" : """ & JSONText(txtRVA.Text) & """," & vbLf & vbTab
+                If cmbRVAMeasure.Text.Replace(" ", "") <> "" Then JSONorig &= """VAMeasure"" : """ & JSONText(cmbRVAMeasure.Text) & """," & vbLf & vbTab
+                If txtRPinhole.Text.Replace(" ", "") <> "" Then JSONorig &= """pinhole"" : """ & JSONText(txtRPinhole.Text) & """," & vbLf & vbTab
                 If RAdd <> 0 Then JSONorig &= """add"" : " & CStr(RAdd).Replace(".00", "") & "," & vbLf & vbTab
-                If txtRNVA.Text.Replace(" ", "") <> "" Then JSONorig &= """nearVision"" : """ & txtRNVA.Text & """," & vbLf & vbTab
-                If txtPreviousRVA.Text <> "" Then JSONorig &= """previousCorrectedVA"" : """ & txtPreviousRVA.Text & """," & vbLf & vbTab
+                If txtRNVA.Text.Replace(" ", "") <> "" Then JSONorig &= """nearVision"" : """ & JSONText(txtRNVA.Text) & """," & vbLf & vbTab
+                If txtPreviousRVA.Text <> "" Then JSONorig &= """previousCorrectedVA"" : """ & JSONText(txtPreviousRVA.Text) & """," & vbLf & vbTab
                 If IsDate(txtPreviousRVADate.Text) Then JSONorig &= """previousCorrectedVADate"" : """ & CDate(txtPreviousRVADate.Text).ToString("yyyy-MM-dd") & """," & vbLf & vbTab
-                If txtRVision.Text.Replace(" ", "") <> "" Then JSONorig &= """unaidedVision"" : """ & txtRVision.Text & """," & vbLf & vbTab
+                If txtRVision.Text.Replace(" ", "") <> "" Then JSONorig &= """unaidedVision"" : """ & JSONText(txtRVision.Text) & """," & vbLf & vbTab
 
                 'end of right eye refraction block
                 JSONorig &= "}," & vbLf & vbTab
@@ -671,23 +674,23 @@ Partial Public Class Referral
                 JSONorig &= """additionalClinicalFindings"" : {" & vbLf & vbTab
 
                 'add top level data
-                If IsDate(txtPressuresDate.Text) Then JSONorig &= """intraocularPressureTime"" : """ & CDate(txtPressuresDate.Text).ToString("HH:mm:ss") & "Z""," & vbLf & vbTab
-                If txtEquipmentDescription.Text.Replace(" ", "") <> "" Then JSONorig &= """tonometerUsed"" : """ & txtEquipmentDescription.Text & """," & vbLf & vbTab
-                If cmbFieldsInstrument.Text.Replace(" ", "") <> "" Then JSONorig &= """fieldsInstrumentUsed"" : """ & cmbFieldsInstrument.Text & """," & vbLf & vbTab
+                If IsDate(txtPressuresDate.Text) Then JSONorig &= """intraocularPressureTime"" : """ & CDate(txtPressuresDate.Text).ToUniversalTime.ToString("HH:mm:ss") & "Z""," & vbLf & vbTab
+                If txtEquipmentDescription.Text.Replace(" ", "") <> "" Then JSONorig &= """tonometerUsed"" : """ & JSONText(txtEquipmentDescription.Text) & """," & vbLf & vbTab
+                If cmbFieldsInstrument.Text.Replace(" ", "") <> "" Then JSONorig &= """fieldsInstrumentUsed"" : """ & JSONText(cmbFieldsInstrument.Text) & """," & vbLf & vbTab
 
 
                 'perimetry
                 JSONorig &= """left"" : {" & vbLf & vbTab
 
                 'add LFields if answered
-                If cmbLFields.Text.Replace(" ", "") <> "" Then JSONorig &= """visualField"" : """ & cmbLFields.Text & """," & vbLf & vbTab
+                If cmbLFields.Text.Replace(" ", "") <> "" Then JSONorig &= """visualField"" : """ & JSONText(cmbLFields.Text) & """," & vbLf & vbTab
 
                 'add LCD data
                 If LCDRatioNumerator <> -1 And LCDRatioDenominator <> -1 Then
-                    ' The integer parts are joined with a literal point: 0 and 4 give 0.4.
+                    ' The parts are joined with a literal point: 0 and "05" give 0.05.
                     JSONorig &= """cdRatio"" : " & LCDRatioNumerator & "." & LCDRatioDenominator & "," & vbLf & vbTab
                 End If
-                If txtLDiscAppearance.Text.Replace(" ", "") <> "" Then JSONorig &= """opticDiscAppearance"" : """ & txtLDiscAppearance.Text.Replace(vbLf, " ").Replace(vbCr, " ").Replace(Environment.NewLine, " ") & """," & vbLf & vbTab
+                If txtLDiscAppearance.Text.Replace(" ", "") <> "" Then JSONorig &= """opticDiscAppearance"" : """ & JSONText(txtLDiscAppearance.Text.Replace(vbLf, " ").Replace(vbCr, " ").Replace(Environment.NewLine, " ")) & """," & vbLf & vbTab
                 ' TrimEnd removes only trailing points, not zeros, so 16.0 typed stays 16.0.
                 If lOver <> 0 Then JSONorig &= """averageIntraocularPressure"" : " & CStr(lOver).TrimEnd(".") & "," & vbLf & vbTab
                 ' If any one of the three readings is non-zero, all three are sent, zeros
@@ -706,13 +709,13 @@ Partial Public Class Referral
                 JSONorig &= """right"" : {" & vbLf & vbTab
 
                 'add RFields if answered
-                If cmbRFields.Text.Replace(" ", "") <> "" Then JSONorig &= """visualField"" : """ & cmbRFields.Text & """," & vbLf & vbTab
+                If cmbRFields.Text.Replace(" ", "") <> "" Then JSONorig &= """visualField"" : """ & JSONText(cmbRFields.Text) & """," & vbLf & vbTab
 
                 'add RCD data
                 If RCDRatioNumerator <> -1 And RCDRatioDenominator <> -1 Then
                     JSONorig &= """cdRatio"" : " & RCDRatioNumerator & "." & RCDRatioDenominator & "," & vbLf & vbTab
                 End If
-                If txtRDiscAppearance.Text.Replace(" ", "") <> "" Then JSONorig &= """opticDiscAppearance"" : """ & txtRDiscAppearance.Text.Replace(vbLf, " ").Replace(vbCr, " ").Replace(Environment.NewLine, " ") & """," & vbLf & vbTab
+                If txtRDiscAppearance.Text.Replace(" ", "") <> "" Then JSONorig &= """opticDiscAppearance"" : """ & JSONText(txtRDiscAppearance.Text.Replace(vbLf, " ").Replace(vbCr, " ").Replace(Environment.NewLine, " ")) & """," & vbLf & vbTab
                 If rOver <> 0 Then JSONorig &= """averageIntraocularPressure"" : " & CStr(rOver).TrimEnd(".") & "," & vbLf & vbTab
                 If rOne <> 0 Or rTwo <> 0 Or rThree <> 0 Then
                     JSONorig &= """intraocularPressureReadings"" : [" & vbLf & vbTab
@@ -735,7 +738,7 @@ Partial Public Class Referral
                 JSONorig &= """dilatedFundusExamination"" : " & chkFundus.Checked.ToString.ToLower & "," & vbLf & vbTab
 
                 'add additional Info if applicable
-                If txtAdditionalInformation.Text.Replace(" ", "") <> "" Then JSONorig &= """additionalInformation"" : """ & txtAdditionalInformation.Text.Replace(vbLf, " ").Replace(vbCr, " ").Replace(Environment.NewLine, " ") & """," & vbLf & vbTab
+                If txtAdditionalInformation.Text.Replace(" ", "") <> "" Then JSONorig &= """additionalInformation"" : """ & JSONText(txtAdditionalInformation.Text.Replace(vbLf, " ").Replace(vbCr, " ").Replace(Environment.NewLine, " ")) & """," & vbLf & vbTab
 
                 'If referring to AI, add AI data
                 If AILeft & AIRight & AIOther.Replace(" ", "") <> "" And (cmbSupplier.SelectedValue = 6 Or cmbSupplier.SelectedValue = 7) Then
@@ -744,9 +747,9 @@ Partial Public Class Referral
                     ' trailing comma and ends with vbLf only, so the final "}" follows it
                     ' directly.
                     JSONorig &= """referAI"" : {" & vbLf & vbTab
-                    If AILeft.Replace(" ", "") <> "" Then JSONorig &= """left"" : """ & AILeft & """," & vbLf & vbTab
-                    If AIRight.Replace(" ", "") <> "" Then JSONorig &= """right"" : """ & AIRight & """," & vbLf & vbTab
-                    If AIOther.Replace(" ", "") <> "" Then JSONorig &= """other"" : """ & AIOther & """," & vbLf & vbTab
+                    If AILeft.Replace(" ", "") <> "" Then JSONorig &= """left"" : """ & JSONText(AILeft) & """," & vbLf & vbTab
+                    If AIRight.Replace(" ", "") <> "" Then JSONorig &= """right"" : """ & JSONText(AIRight) & """," & vbLf & vbTab
+                    If AIOther.Replace(" ", "") <> "" Then JSONorig &= """other"" : """ & JSONText(AIOther) & """," & vbLf & vbTab
                     JSONorig &= "}" & vbLf
                 End If
 

@@ -426,10 +426,10 @@ Partial Public Class Referral
                             End If
                         Case 6 'Optimed Radius (live)
                             Dim ReturnJSON As String = HTTPGETOptimedPDF(New Uri(apiEndpoint), apiKey, apiVersion)
-                            ' Only a response that is exactly this compact text counts as "no
-                            ' PDF". Any other response, including one with extra spaces, takes the
-                            ' download branch and reads "referralPdf".
-                            If ReturnJSON <> "{""referralPdf"":""""}" Then
+                            ' Only a response with "referralPdf" that is not exactly this compact
+                            ' text takes the download branch; an error response shows its
+                            ' errorVerbose, and the compact empty answer counts as "no PDF".
+                            If ReturnJSON.Contains("""referralPdf""") AndAlso ReturnJSON <> "{""referralPdf"":""""}" Then
                                 Dim strPDFURL As String = GetValueFromJSON(ReturnJSON, "referralPdf").Replace(Chr(34), "")
                                 sfdPDF.FileName = "Referral " & txtForename.Text & " " & txtSurname.Text & " " & Now.ToString("yyyyMMdd") & ".pdf"
                                 If sfdPDF.ShowDialog() = Windows.Forms.DialogResult.OK Then
@@ -443,7 +443,7 @@ Partial Public Class Referral
                             End If
                         Case 7 'Optimed Radius (test)
                             Dim ReturnJSON As String = HTTPGETOptimedPDF(New Uri(apiEndpoint), apiKey, apiVersion)
-                            If ReturnJSON <> "{""referralPdf"":""""}" Then
+                            If ReturnJSON.Contains("""referralPdf""") AndAlso ReturnJSON <> "{""referralPdf"":""""}" Then
                                 Dim strPDFURL As String = GetValueFromJSON(ReturnJSON, "referralPdf").Replace(Chr(34), "")
                                 sfdPDF.FileName = "Referral " & txtForename.Text & " " & txtSurname.Text & " " & Now.ToString("yyyyMMdd") & ".pdf"
                                 If sfdPDF.ShowDialog() = Windows.Forms.DialogResult.OK Then

@@ -71,7 +71,7 @@ Partial Class UnsavedChanges
         Me.AcceptButton = Me.btnSave
         Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
-        Me.CancelButton = Me.btnDiscard
+        Me.CancelButton = Me.btnCancel
         Me.ClientSize = New System.Drawing.Size(374, 82)
         Me.Controls.Add(Me.btnCancel)
         Me.Controls.Add(Me.btnDiscard)

@@ -79,6 +79,11 @@ Public Class ReferralTests
                                Ui.Click(r.btnAddClinicalTerm)
                            Next
                            Ui.DeleteRow(r.dgvClinicalTerms, 2)
+                           Dim referralDate As String = r.txtReferralDate.Text
+                           r.txtReferralDate.Text = ""
+                           Ui.Click(r.btnSave)
+                           Assert.Equal(DialogResult.None, r.DialogResult)
+                           r.txtReferralDate.Text = referralDate
                            Ui.Click(r.btnSave)
                            Ui.Click(r.btnClose)
                        End Sub)
@@ -87,9 +92,16 @@ Public Class ReferralTests
                            Assert.True(r.chkFundus.Checked)
                            Assert.Equal({"Glaucoma suspect", "Ocular hypertension"}, Terms(r))
                            Assert.Equal({"Plano", "-2.50", "2Out 1.5Up", "+2.50", "20-Nov-2026"}, {r.txtRSph.Text, r.txtLSph.Text, r.txtRDPrism.Text, r.txtLAdd.Text, r.txtExamDate.Text})
+                           ' Windows paints an owner-drawn combo's box with index -1 when nothing is selected
+                           For Each combo As ComboBox In {r.cmbRVAMeasure, r.cmbLVAMeasure, r.cmbFieldsInstrument}
+                               Using g As Drawing.Graphics = combo.CreateGraphics()
+                                   GetType(ComboBox).GetMethod("OnDrawItem", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(
+                                       combo, {New DrawItemEventArgs(g, combo.Font, combo.ClientRectangle, -1, DrawItemState.None)})
+                               End Using
+                           Next
                            Ui.Click(r.btnClose)
                        End Sub)
-        Assert.Empty(Ui.Messages)
+        Assert.Equal({"Please enter a valid referral date and date of birth."}, Ui.Messages)
         main.Close()
     End Sub
 
@@ -123,6 +135,12 @@ Public Class ReferralTests
                            Ui.Answer(Of UnsavedChanges)(Sub(d) d.btnCancel.PerformClick())
                            Ui.Click(r.btnClose)
                            Assert.Equal(DialogResult.None, r.DialogResult)
+                           ' Escape presses the dialog's CancelButton
+                           Ui.Answer(Of UnsavedChanges)(Sub(d)
+                                                            CType(d.CancelButton, Button).PerformClick()
+                                                            Assert.Equal(DialogResult.Cancel, d.DialogResult)
+                                                        End Sub)
+                           Ui.Click(r.btnClose)
                            Ui.Answer(Of UnsavedChanges)(Sub(d) d.btnDiscard.PerformClick())
                            Ui.Click(r.btnClose)
                        End Sub)

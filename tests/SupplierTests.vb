@@ -15,6 +15,8 @@ Public Class SupplierTests
     ''' <summary>A new referral for the cookie's patient, saved, then submitted to the supplier through the form.</summary>
     Private Shared Function Submitted(main As Main, supplierID As Integer) As Integer
         Ui.Answer(Of Referral)(Sub(r)
+                                   r.txtReason.Text = "Sees ""halos"" at night"
+                                   r.cmbLCDRatio.Text = "0.05"
                                    Ui.Click(r.btnSave)
                                    r.cmbSupplier.SelectedValue = supplierID
                                    Ui.Answer("Yes")
@@ -46,6 +48,8 @@ Public Class SupplierTests
         Dim audit As Data.DataRow = Query("SELECT * FROM dbo.NHSJSONAudit WHERE NHSReferralID = @p0", id).Rows.Cast(Of Data.DataRow)().Single()
         Assert.Equal({"S", guid}, {CStr(audit("Action")), CStr(audit("ServiceGUID"))})
         Assert.Contains("""NHSNumber"" : ""943 476 5919""", CStr(audit("JSON")))
+        Assert.Contains("""reasonForReferral"" : ""Sees \""halos\"" at night""", CStr(audit("JSON")))
+        Assert.Contains("""cdRatio"" : 0.05,", CStr(audit("JSON")))
         Assert.Equal({"Are you sure you are ready to submit this referral?"}, Ui.Messages.Take(1))
         main.Close()
     End Sub
@@ -144,6 +148,15 @@ Public Class SupplierTests
                       End Sub)
 
         Assert.Equal({"The referral has not yet been submitted.", "The referral has not yet been submitted.", "Referral CIN-0001 was not found."}, Ui.Messages)
+
+        ' Optimed answers a referral it does not know with errorVerbose, not with referralPdf
+        Dim optimed As Integer = Submitted(main, 6)
+        Query("UPDATE dbo.NHSReferral SET ServiceGUID = 'OPT-0001' WHERE NHSReferralID = @p0", optimed)
+        Open(main, optimed, Sub(r)
+                                Ui.Click(r.btnGetPDF)
+                                Ui.Click(r.btnClose)
+                            End Sub)
+        Assert.Equal("Referral OPT-0001 was not found.", Ui.Messages.Last())
         main.Close()
     End Sub
 
