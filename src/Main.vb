@@ -132,13 +132,17 @@ Public Class Main
 
         Dim responseString As String = ""
 
-        If request.GetResponse.ContentLength > 0 Then
+        Dim response As WebResponse = request.GetResponse
 
-            Dim reader = New StreamReader(request.GetResponse.GetResponseStream())
+        If response.ContentLength <> 0 Then
+
+            Dim reader = New StreamReader(response.GetResponseStream())
             responseString = GetValueFromJSON(reader.ReadToEnd, "expiryDate")
             reader.Close()
 
         End If
+
+        response.Close()
 
         If IsDate(responseString) Then
             Return CDate(responseString)

@@ -203,7 +203,12 @@ Public Class SupplierServices
             evonnectExpiry = Today.AddYears(1)
             Reply(context, 200, "application/json", Json(New JsonObject From {{"api-key", "{" & keys("evonnect") & "}"}}))
         Else
-            Reply(context, 200, "application/json", Json(New JsonObject From {{"expiryDate", evonnectExpiry.ToString("yyyy-MM-dd")}}))
+            ' The expiry comes chunked, with no Content-Length, as a web service may send it
+            Dim body As Byte() = Json(New JsonObject From {{"expiryDate", evonnectExpiry.ToString("yyyy-MM-dd")}})
+            context.Response.ContentType = "application/json"
+            context.Response.SendChunked = True
+            context.Response.OutputStream.Write(body, 0, body.Length)
+            context.Response.Close()
         End If
     End Sub
 
@@ -266,7 +271,7 @@ Public Class SupplierServices
         Return Encoding.UTF8.GetBytes(value.ToJsonString())
     End Function
 
-    ' Every answer carries its Content-Length, which the program's EVonnect calls read
+    ' An answer with its Content-Length
     Private Shared Sub Reply(context As HttpListenerContext, status As Integer, contentType As String, body As Byte())
         context.Response.StatusCode = status
         context.Response.ContentType = contentType
