@@ -84,11 +84,11 @@ Partial Public Class Referral
             cmbSupplier.DisplayMember = "SupplierName"
             cmbSupplier.ValueMember = "NHSSupplierID"
             cmbSupplier.DataSource = supplierTable
-            ' With exactly two supplier rows the second is preselected; otherwise the first row is
-            ' selected.
+            ' With exactly two supplier rows the second is preselected; otherwise the first row, if
+            ' there is one, is selected.
             If supplierTable.Rows.Count = 2 Then
                 cmbSupplier.SelectedIndex = 1
-            Else
+            ElseIf supplierTable.Rows.Count > 0 Then
                 cmbSupplier.SelectedIndex = 0
             End If
 

@@ -488,10 +488,10 @@ Partial Public Class Referral
                 If clear Then
 
                     ' The supplier index is 1 when supplierTable has exactly two rows, otherwise
-                    ' 0.
+                    ' 0, unless it has none.
                     If supplierTable.Rows.Count = 2 Then
                         cmbSupplier.SelectedIndex = 1
-                    Else
+                    ElseIf supplierTable.Rows.Count > 0 Then
                         cmbSupplier.SelectedIndex = 0
                     End If
 
