@@ -206,15 +206,15 @@ Partial Public Class Referral
             'validation to ensure that only legal values are saved to database
             If IsNumeric(cmbLCDRatio.Text) = True Then
                 Dim temp As String()
-                ' The ratio is stored as two integers: the parts before and after the decimal
-                ' point. For example, "0.45" gives 0 and 45. Text with no point, such as "1",
-                ' splits into one part and both columns get null. Any non-numeric text also gives
-                ' null for both.
+                ' The ratio is stored in two parts: the integer before the decimal point and the
+                ' digits after it, as text so that a leading zero stays. For example, "0.05" gives
+                ' 0 and "05". Text with no point, such as "1", splits into one part and both
+                ' columns get null. Any non-numeric text also gives null for both.
                 temp = cmbLCDRatio.Text.Split(".")
                 If temp.Count = 2 Then
                     If IsNumeric(temp(0)) = True And IsNumeric(temp(1)) = True Then
                         adp.SelectCommand.Parameters.AddWithValue("@LeftCDRatio1", CInt(temp(0)))
-                        adp.SelectCommand.Parameters.AddWithValue("@LeftCDRatio2", CInt(temp(1)))
+                        adp.SelectCommand.Parameters.AddWithValue("@LeftCDRatio2", temp(1))
                     Else
                         adp.SelectCommand.Parameters.AddWithValue("@LeftCDRatio1", DBNull.Value)
                         adp.SelectCommand.Parameters.AddWithValue("@LeftCDRatio2", DBNull.Value)
@@ -240,7 +240,7 @@ Partial Public Class Referral
                 If temp.Count = 2 Then
                     If IsNumeric(temp(0)) = True And IsNumeric(temp(1)) = True Then
                         adp.SelectCommand.Parameters.AddWithValue("@RightCDRatio1", CInt(temp(0)))
-                        adp.SelectCommand.Parameters.AddWithValue("@RightCDRatio2", CInt(temp(1)))
+                        adp.SelectCommand.Parameters.AddWithValue("@RightCDRatio2", temp(1))
                     Else
                         adp.SelectCommand.Parameters.AddWithValue("@RightCDRatio1", DBNull.Value)
                         adp.SelectCommand.Parameters.AddWithValue("@RightCDRatio2", DBNull.Value)
