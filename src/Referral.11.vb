@@ -78,6 +78,7 @@ Partial Public Class Referral
         Dim rec As New PostCoderWebSOAPPortTypeClient
         Dim ThrfareResult As PostCoderService.ThrfareAddressResult
         ThrfareResult = rec.getThrfareAddresses(postcode, "VBNetTestThoroughfare", PCUsername, PCPassword)
+        rec.Close()
 
         'Increment the postcode lookup counter in Utilities
         Dim da As New SqlDataAdapter
