@@ -204,11 +204,7 @@ Public Class SupplierServices
             Reply(context, 200, "application/json", Json(New JsonObject From {{"api-key", "{" & keys("evonnect") & "}"}}))
         Else
             ' The expiry comes chunked, with no Content-Length, as a web service may send it
-            Dim body As Byte() = Json(New JsonObject From {{"expiryDate", evonnectExpiry.ToString("yyyy-MM-dd")}})
-            context.Response.ContentType = "application/json"
-            context.Response.SendChunked = True
-            context.Response.OutputStream.Write(body, 0, body.Length)
-            context.Response.Close()
+            Reply(context, 200, "application/json", Json(New JsonObject From {{"expiryDate", evonnectExpiry.ToString("yyyy-MM-dd")}}), chunked:=True)
         End If
     End Sub
 
@@ -271,11 +267,11 @@ Public Class SupplierServices
         Return Encoding.UTF8.GetBytes(value.ToJsonString())
     End Function
 
-    ' An answer with its Content-Length
-    Private Shared Sub Reply(context As HttpListenerContext, status As Integer, contentType As String, body As Byte())
+    ' An answer with its Content-Length, or chunked with none
+    Private Shared Sub Reply(context As HttpListenerContext, status As Integer, contentType As String, body As Byte(), Optional chunked As Boolean = False)
         context.Response.StatusCode = status
         context.Response.ContentType = contentType
-        context.Response.ContentLength64 = body.Length
+        If chunked Then context.Response.SendChunked = True Else context.Response.ContentLength64 = body.Length
         context.Response.OutputStream.Write(body, 0, body.Length)
         context.Response.Close()
     End Sub
