@@ -71,7 +71,7 @@ Public Class Main
                         daUpdates.UpdateCommand.CommandType = CommandType.StoredProcedure
                         daUpdates.UpdateCommand.Connection.Open()
                         daUpdates.UpdateCommand.Parameters.AddWithValue("@NHSBranchDataID", row.Item("NHSBranchDataID"))
-                        daUpdates.UpdateCommand.Parameters.AddWithValue("@APIKey", EncryptText(GetNewAPIKeyEVonnnect(New Uri(CStr(row.Item("APICreateEndpoint"))), DecryptText(row.Item("APIKey")), DecryptText(row.Item("APIClientID")))))
+                        daUpdates.UpdateCommand.Parameters.AddWithValue("@APIKey", EncryptText(GetNewAPIKeyEVonnect(New Uri(CStr(row.Item("APICreateEndpoint"))), DecryptText(row.Item("APIKey")), DecryptText(row.Item("APIClientID")))))
 
                         daUpdates.UpdateCommand.ExecuteNonQuery()
                         daUpdates.UpdateCommand.Connection.Close()
@@ -152,7 +152,7 @@ Public Class Main
 
     End Function
 
-    Private Function GetNewAPIKeyEVonnnect(uri As Uri, APIKey As String, clientID As String) As String
+    Private Function GetNewAPIKeyEVonnect(uri As Uri, APIKey As String, clientID As String) As String
 
         Dim request As WebRequest = WebRequest.Create(uri)
 

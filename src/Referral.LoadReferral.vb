@@ -12,20 +12,20 @@ Partial Public Class Referral
         Try
 
             Dim referralTable As New DataTable
-            Dim referralAdapater As New SqlDataAdapter
-            referralAdapater.SelectCommand = New SqlCommand
-            referralAdapater.SelectCommand.Connection = New SqlConnection(utilitiesConnString)
-            referralAdapater.SelectCommand.CommandType = CommandType.StoredProcedure
-            referralAdapater.SelectCommand.CommandText = "NHSGetReferral"
+            Dim referralAdapter As New SqlDataAdapter
+            referralAdapter.SelectCommand = New SqlCommand
+            referralAdapter.SelectCommand.Connection = New SqlConnection(utilitiesConnString)
+            referralAdapter.SelectCommand.CommandType = CommandType.StoredProcedure
+            referralAdapter.SelectCommand.CommandText = "NHSGetReferral"
             ' AddWithValue takes the parameter type from the runtime type of glNHSReferralID.
-            referralAdapater.SelectCommand.Parameters.AddWithValue("@NHSReferralID", glNHSReferralID)
+            referralAdapter.SelectCommand.Parameters.AddWithValue("@NHSReferralID", glNHSReferralID)
 
             ' Fill leaves the connection open because it was opened explicitly, so the Close below
             ' is what releases it.
-            referralAdapater.SelectCommand.Connection.Open()
-            referralAdapater.Fill(referralTable)
-            referralAdapater.SelectCommand.Connection.Close()
-            referralAdapater.Dispose()
+            referralAdapter.SelectCommand.Connection.Open()
+            referralAdapter.Fill(referralTable)
+            referralAdapter.SelectCommand.Connection.Close()
+            referralAdapter.Dispose()
 
             ' This is True from here until the end of a successful load. It covers every control
             ' assignment below, including chkGuardianPostcode.
