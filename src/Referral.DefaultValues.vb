@@ -14,26 +14,26 @@ Partial Public Class Referral
             ' when the Try block finishes without an exception.
             formLoading = True
 
-            'Pressures
-            Dim pressureDataTable As New DataTable
-            Dim pressuresAdapter As New SqlDataAdapter
-            pressuresAdapter.SelectCommand = New SqlCommand
-            pressuresAdapter.SelectCommand.Connection = New SqlConnection(utilitiesConnString)
-            pressuresAdapter.SelectCommand.CommandType = CommandType.StoredProcedure
-            pressuresAdapter.SelectCommand.CommandText = "NHSGetReferralDefaultValues"
+            'Default values from the latest exam
+            Dim defaultValuesTable As New DataTable
+            Dim defaultValuesAdapter As New SqlDataAdapter
+            defaultValuesAdapter.SelectCommand = New SqlCommand
+            defaultValuesAdapter.SelectCommand.Connection = New SqlConnection(utilitiesConnString)
+            defaultValuesAdapter.SelectCommand.CommandType = CommandType.StoredProcedure
+            defaultValuesAdapter.SelectCommand.CommandText = "NHSGetReferralDefaultValues"
             ' The procedure is given both the patient and this machine's name, so the row returned
             ' can depend on the workstation.
-            pressuresAdapter.SelectCommand.Parameters.AddWithValue("@PatientID", glPatientID)
-            pressuresAdapter.SelectCommand.Parameters.AddWithValue("@ComputerName", System.Environment.MachineName)
-            pressuresAdapter.SelectCommand.Connection.Open()
-            pressuresAdapter.Fill(pressureDataTable)
-            pressuresAdapter.SelectCommand.Connection.Close()
-            pressuresAdapter.Dispose()
+            defaultValuesAdapter.SelectCommand.Parameters.AddWithValue("@PatientID", glPatientID)
+            defaultValuesAdapter.SelectCommand.Parameters.AddWithValue("@ComputerName", System.Environment.MachineName)
+            defaultValuesAdapter.SelectCommand.Connection.Open()
+            defaultValuesAdapter.Fill(defaultValuesTable)
+            defaultValuesAdapter.SelectCommand.Connection.Close()
+            defaultValuesAdapter.Dispose()
 
             ' Only row 0 is read. Any further rows are ignored, and no rows means a message and
             ' closing the form.
-            If pressureDataTable.Rows.Count > 0 Then
-                glPatientIdentifier = pressureDataTable.Rows(0).Item("PatientIdentifier")
+            If defaultValuesTable.Rows.Count > 0 Then
+                glPatientIdentifier = defaultValuesTable.Rows(0).Item("PatientIdentifier")
 
                 'load prescription data
                 Dim prismText As String = ""
@@ -41,13 +41,13 @@ Partial Public Class Referral
                 ' Values here are assigned or passed to CStr without a DBNull check. A null in one
                 ' of these columns raises an exception, which the Catch reports before closing the
                 ' form.
-                txtLVision.Text = pressureDataTable.Rows(0).Item("LeftVision")
-                txtRVision.Text = pressureDataTable.Rows(0).Item("RightVision")
+                txtLVision.Text = defaultValuesTable.Rows(0).Item("LeftVision")
+                txtRVision.Text = defaultValuesTable.Rows(0).Item("RightVision")
 
                 ' Sphere display rules: non-negative values get a "+", zero shows "Plano", and
                 ' anything non-numeric, including an empty value from a null, shows "Bal". For
                 ' example, 1.25 becomes "+1.25", -2.5 stays "-2.5", and 0.00 becomes "Plano".
-                txtRSph.Text = pressureDataTable.Rows(0).Item("RightSph").ToString
+                txtRSph.Text = defaultValuesTable.Rows(0).Item("RightSph").ToString
                 If IsNumeric(txtRSph.Text) Then
                     If txtRSph.Text >= 0 Then
                         txtRSph.Text = "+" & txtRSph.Text
@@ -63,7 +63,7 @@ Partial Public Class Referral
 
                 ' Cylinder gets only the "+" for non-negative values. There is no Plano or Bal
                 ' substitution, so non-numeric text is shown as it is.
-                txtRCyl.Text = pressureDataTable.Rows(0).Item("RightCyl").ToString
+                txtRCyl.Text = defaultValuesTable.Rows(0).Item("RightCyl").ToString
                 If IsNumeric(txtRCyl.Text) Then
                     If txtRCyl.Text >= 0 Then
                         txtRCyl.Text = "+" & txtRCyl.Text
@@ -72,13 +72,13 @@ Partial Public Class Referral
 
                 ' Drops the decimal from whole-number axes, e.g. "90.0" becomes "90". Other values
                 ' are shown unchanged.
-                If pressureDataTable.Rows(0).Item("RightAxis").ToString.EndsWith(".0") Then
-                    txtRAxis.Text = pressureDataTable.Rows(0).Item("RightAxis").ToString.Replace(".0", "")
+                If defaultValuesTable.Rows(0).Item("RightAxis").ToString.EndsWith(".0") Then
+                    txtRAxis.Text = defaultValuesTable.Rows(0).Item("RightAxis").ToString.Replace(".0", "")
                 Else
-                    txtRAxis.Text = pressureDataTable.Rows(0).Item("RightAxis").ToString
+                    txtRAxis.Text = defaultValuesTable.Rows(0).Item("RightAxis").ToString
                 End If
 
-                txtLSph.Text = pressureDataTable.Rows(0).Item("LeftSph").ToString
+                txtLSph.Text = defaultValuesTable.Rows(0).Item("LeftSph").ToString
                 If IsNumeric(txtLSph.Text) Then
                     If txtLSph.Text >= 0 Then
                         txtLSph.Text = "+" & txtLSph.Text
@@ -90,17 +90,17 @@ Partial Public Class Referral
                     txtLSph.Text = "Bal"
                 End If
 
-                txtLCyl.Text = pressureDataTable.Rows(0).Item("LeftCyl").ToString
+                txtLCyl.Text = defaultValuesTable.Rows(0).Item("LeftCyl").ToString
                 If IsNumeric(txtLCyl.Text) Then
                     If txtLCyl.Text >= 0 Then
                         txtLCyl.Text = "+" & txtLCyl.Text
                     End If
                 End If
 
-                If pressureDataTable.Rows(0).Item("LeftAxis").ToString.EndsWith(".0") Then
-                    txtLAxis.Text = pressureDataTable.Rows(0).Item("LeftAxis").ToString.Replace(".0", "")
+                If defaultValuesTable.Rows(0).Item("LeftAxis").ToString.EndsWith(".0") Then
+                    txtLAxis.Text = defaultValuesTable.Rows(0).Item("LeftAxis").ToString.Replace(".0", "")
                 Else
-                    txtLAxis.Text = pressureDataTable.Rows(0).Item("LeftAxis").ToString
+                    txtLAxis.Text = defaultValuesTable.Rows(0).Item("LeftAxis").ToString
                 End If
 
                 ' A prism is written only when both the horizontal and vertical values are
@@ -109,16 +109,16 @@ Partial Public Class Referral
                 ' means Down). For example, -2 and 1.5 give "2Out 1.5Up".
                 prismText = ""
 
-                If IsNumeric(pressureDataTable.Rows(0).Item("RightHorizontalDistPrism")) And IsNumeric(pressureDataTable.Rows(0).Item("RightVerticalDistPrism")) Then
-                    prismText &= CStr(Math.Abs(pressureDataTable.Rows(0).Item("RightHorizontalDistPrism")))
-                    If pressureDataTable.Rows(0).Item("RightHorizontalDistPrism") < 0 Then
+                If IsNumeric(defaultValuesTable.Rows(0).Item("RightHorizontalDistPrism")) And IsNumeric(defaultValuesTable.Rows(0).Item("RightVerticalDistPrism")) Then
+                    prismText &= CStr(Math.Abs(defaultValuesTable.Rows(0).Item("RightHorizontalDistPrism")))
+                    If defaultValuesTable.Rows(0).Item("RightHorizontalDistPrism") < 0 Then
                         prismText &= "Out "
                     Else
                         prismText &= "In "
                     End If
 
-                    prismText &= CStr(Math.Abs(pressureDataTable.Rows(0).Item("RightVerticalDistPrism")))
-                    If pressureDataTable.Rows(0).Item("RightVerticalDistPrism") < 0 Then
+                    prismText &= CStr(Math.Abs(defaultValuesTable.Rows(0).Item("RightVerticalDistPrism")))
+                    If defaultValuesTable.Rows(0).Item("RightVerticalDistPrism") < 0 Then
                         prismText &= "Down"
                     Else
                         prismText &= "Up"
@@ -139,16 +139,16 @@ Partial Public Class Referral
 
                 ' Same prism rules as the right distance prism.
                 prismText = ""
-                If IsNumeric(pressureDataTable.Rows(0).Item("LeftHorizontalDistPrism")) And IsNumeric(pressureDataTable.Rows(0).Item("LeftVerticalDistPrism")) Then
-                    prismText &= CStr(Math.Abs(pressureDataTable.Rows(0).Item("LeftHorizontalDistPrism")))
-                    If pressureDataTable.Rows(0).Item("LeftHorizontalDistPrism") < 0 Then
+                If IsNumeric(defaultValuesTable.Rows(0).Item("LeftHorizontalDistPrism")) And IsNumeric(defaultValuesTable.Rows(0).Item("LeftVerticalDistPrism")) Then
+                    prismText &= CStr(Math.Abs(defaultValuesTable.Rows(0).Item("LeftHorizontalDistPrism")))
+                    If defaultValuesTable.Rows(0).Item("LeftHorizontalDistPrism") < 0 Then
                         prismText &= "Out "
                     Else
                         prismText &= "In "
                     End If
 
-                    prismText &= CStr(Math.Abs(pressureDataTable.Rows(0).Item("LeftVerticalDistPrism")))
-                    If pressureDataTable.Rows(0).Item("LeftVerticalDistPrism") < 0 Then
+                    prismText &= CStr(Math.Abs(defaultValuesTable.Rows(0).Item("LeftVerticalDistPrism")))
+                    If defaultValuesTable.Rows(0).Item("LeftVerticalDistPrism") < 0 Then
                         prismText &= "Down"
                     Else
                         prismText &= "Up"
@@ -164,19 +164,19 @@ Partial Public Class Referral
                     txtLDPrism.Text = ""
                 End If
 
-                txtLVA.Text = pressureDataTable.Rows(0).Item("LeftVA")
-                txtRVA.Text = pressureDataTable.Rows(0).Item("RightVA")
+                txtLVA.Text = defaultValuesTable.Rows(0).Item("LeftVA")
+                txtRVA.Text = defaultValuesTable.Rows(0).Item("RightVA")
 
                 ' Add values follow the cylinder rule: a "+" only for non-negative numbers, with
                 ' no Plano or Bal.
-                txtLAdd.Text = pressureDataTable.Rows(0).Item("LeftAdd").ToString
+                txtLAdd.Text = defaultValuesTable.Rows(0).Item("LeftAdd").ToString
                 If IsNumeric(txtLAdd.Text) Then
                     If txtLAdd.Text >= 0 Then
                         txtLAdd.Text = "+" & txtLAdd.Text
                     End If
                 End If
 
-                txtRAdd.Text = pressureDataTable.Rows(0).Item("RightAdd").ToString
+                txtRAdd.Text = defaultValuesTable.Rows(0).Item("RightAdd").ToString
                 If IsNumeric(txtRAdd.Text) Then
                     If txtRAdd.Text >= 0 Then
                         txtRAdd.Text = "+" & txtRAdd.Text
@@ -185,16 +185,16 @@ Partial Public Class Referral
 
                 ' Same prism rules as the right distance prism.
                 prismText = ""
-                If IsNumeric(pressureDataTable.Rows(0).Item("RightHorizontalNearPrism")) And IsNumeric(pressureDataTable.Rows(0).Item("RightVerticalNearPrism")) Then
-                    prismText &= CStr(Math.Abs(pressureDataTable.Rows(0).Item("RightHorizontalNearPrism")))
-                    If pressureDataTable.Rows(0).Item("RightHorizontalNearPrism") < 0 Then
+                If IsNumeric(defaultValuesTable.Rows(0).Item("RightHorizontalNearPrism")) And IsNumeric(defaultValuesTable.Rows(0).Item("RightVerticalNearPrism")) Then
+                    prismText &= CStr(Math.Abs(defaultValuesTable.Rows(0).Item("RightHorizontalNearPrism")))
+                    If defaultValuesTable.Rows(0).Item("RightHorizontalNearPrism") < 0 Then
                         prismText &= "Out "
                     Else
                         prismText &= "In "
                     End If
 
-                    prismText &= CStr(Math.Abs(pressureDataTable.Rows(0).Item("RightVerticalNearPrism")))
-                    If pressureDataTable.Rows(0).Item("RightVerticalNearPrism") < 0 Then
+                    prismText &= CStr(Math.Abs(defaultValuesTable.Rows(0).Item("RightVerticalNearPrism")))
+                    If defaultValuesTable.Rows(0).Item("RightVerticalNearPrism") < 0 Then
                         prismText &= "Down"
                     Else
                         prismText &= "Up"
@@ -211,16 +211,16 @@ Partial Public Class Referral
                 End If
 
                 prismText = ""
-                If IsNumeric(pressureDataTable.Rows(0).Item("LeftHorizontalNearPrism")) And IsNumeric(pressureDataTable.Rows(0).Item("LeftVerticalNearPrism")) Then
-                    prismText &= CStr(Math.Abs(pressureDataTable.Rows(0).Item("LeftHorizontalNearPrism")))
-                    If pressureDataTable.Rows(0).Item("LeftHorizontalNearPrism") < 0 Then
+                If IsNumeric(defaultValuesTable.Rows(0).Item("LeftHorizontalNearPrism")) And IsNumeric(defaultValuesTable.Rows(0).Item("LeftVerticalNearPrism")) Then
+                    prismText &= CStr(Math.Abs(defaultValuesTable.Rows(0).Item("LeftHorizontalNearPrism")))
+                    If defaultValuesTable.Rows(0).Item("LeftHorizontalNearPrism") < 0 Then
                         prismText &= "Out "
                     Else
                         prismText &= "In "
                     End If
 
-                    prismText &= CStr(Math.Abs(pressureDataTable.Rows(0).Item("LeftVerticalNearPrism")))
-                    If pressureDataTable.Rows(0).Item("LeftVerticalNearPrism") < 0 Then
+                    prismText &= CStr(Math.Abs(defaultValuesTable.Rows(0).Item("LeftVerticalNearPrism")))
+                    If defaultValuesTable.Rows(0).Item("LeftVerticalNearPrism") < 0 Then
                         prismText &= "Down"
                     Else
                         prismText &= "Up"
@@ -236,155 +236,155 @@ Partial Public Class Referral
                     txtLNPrism.Text = ""
                 End If
 
-                txtLNVA.Text = pressureDataTable.Rows(0).Item("LeftNVA")
-                txtRNVA.Text = pressureDataTable.Rows(0).Item("RightNVA")
+                txtLNVA.Text = defaultValuesTable.Rows(0).Item("LeftNVA")
+                txtRNVA.Text = defaultValuesTable.Rows(0).Item("RightNVA")
 
                 'exam date
-                If IsDBNull(pressureDataTable.Rows(0).Item("ExamDate")) Then
+                If IsDBNull(defaultValuesTable.Rows(0).Item("ExamDate")) Then
                     txtExamDate.Text = ""
                 Else
                     ' The MMM month abbreviation comes from the current culture.
-                    txtExamDate.Text = CDate(pressureDataTable.Rows(0).Item("ExamDate")).ToString("dd-MMM-yyyy")
+                    txtExamDate.Text = CDate(defaultValuesTable.Rows(0).Item("ExamDate")).ToString("dd-MMM-yyyy")
                 End If
 
                 'Patient Details
-                txtNHSNumber.Text = CStr(pressureDataTable.Rows(0).Item("NHSNo"))
-                txtTitle.Text = CStr(pressureDataTable.Rows(0).Item("Title"))
-                txtForename.Text = CStr(pressureDataTable.Rows(0).Item("Forename"))
-                txtSurname.Text = CStr(pressureDataTable.Rows(0).Item("Surname"))
-                txtSex.Text = CStr(pressureDataTable.Rows(0).Item("Gender"))
+                txtNHSNumber.Text = CStr(defaultValuesTable.Rows(0).Item("NHSNo"))
+                txtTitle.Text = CStr(defaultValuesTable.Rows(0).Item("Title"))
+                txtForename.Text = CStr(defaultValuesTable.Rows(0).Item("Forename"))
+                txtSurname.Text = CStr(defaultValuesTable.Rows(0).Item("Surname"))
+                txtSex.Text = CStr(defaultValuesTable.Rows(0).Item("Gender"))
 
-                txtAddress1.Text = CStr(pressureDataTable.Rows(0).Item("Address1"))
-                txtAddress2.Text = CStr(pressureDataTable.Rows(0).Item("Address2"))
-                txtAddress3.Text = CStr(pressureDataTable.Rows(0).Item("Address3"))
-                txtAddress4.Text = CStr(pressureDataTable.Rows(0).Item("Address4"))
-                txtAddress5.Text = CStr(pressureDataTable.Rows(0).Item("Address5"))
-                txtPostcode.Text = CStr(pressureDataTable.Rows(0).Item("Postcode"))
+                txtAddress1.Text = CStr(defaultValuesTable.Rows(0).Item("Address1"))
+                txtAddress2.Text = CStr(defaultValuesTable.Rows(0).Item("Address2"))
+                txtAddress3.Text = CStr(defaultValuesTable.Rows(0).Item("Address3"))
+                txtAddress4.Text = CStr(defaultValuesTable.Rows(0).Item("Address4"))
+                txtAddress5.Text = CStr(defaultValuesTable.Rows(0).Item("Address5"))
+                txtPostcode.Text = CStr(defaultValuesTable.Rows(0).Item("Postcode"))
 
-                txtDayPhone.Text = CStr(pressureDataTable.Rows(0).Item("DayPhone"))
-                txtEveningPhone.Text = CStr(pressureDataTable.Rows(0).Item("EveningPhone"))
-                txtMobile.Text = CStr(pressureDataTable.Rows(0).Item("Mobile"))
-                txtEmail.Text = CStr(pressureDataTable.Rows(0).Item("HomeEmail"))
+                txtDayPhone.Text = CStr(defaultValuesTable.Rows(0).Item("DayPhone"))
+                txtEveningPhone.Text = CStr(defaultValuesTable.Rows(0).Item("EveningPhone"))
+                txtMobile.Text = CStr(defaultValuesTable.Rows(0).Item("Mobile"))
+                txtEmail.Text = CStr(defaultValuesTable.Rows(0).Item("HomeEmail"))
 
                 ' DOB has no null check, unlike ExamDate, so a null DOB ends in the Catch.
-                txtDOB.Text = CDate(pressureDataTable.Rows(0).Item("DOB")).ToString("dd-MMM-yyyy")
+                txtDOB.Text = CDate(defaultValuesTable.Rows(0).Item("DOB")).ToString("dd-MMM-yyyy")
 
-                txtGOCNumber.Text = CStr(pressureDataTable.Rows(0).Item("GOCNumber"))
+                txtGOCNumber.Text = CStr(defaultValuesTable.Rows(0).Item("GOCNumber"))
 
-                txtOptomTitle.Text = CStr(pressureDataTable.Rows(0).Item("UserTitle"))
-                txtOptomForename.Text = CStr(pressureDataTable.Rows(0).Item("UserForename"))
-                txtOptomSurname.Text = CStr(pressureDataTable.Rows(0).Item("UserSurname"))
+                txtOptomTitle.Text = CStr(defaultValuesTable.Rows(0).Item("UserTitle"))
+                txtOptomForename.Text = CStr(defaultValuesTable.Rows(0).Item("UserForename"))
+                txtOptomSurname.Text = CStr(defaultValuesTable.Rows(0).Item("UserSurname"))
 
                 ' These practice and clinician values are kept in form variables, not on-screen
                 ' controls.
-                optomUserAccountID = pressureDataTable.Rows(0).Item("OptomUserAccountID")
-                branchName = CStr(pressureDataTable.Rows(0).Item("BranchName"))
-                ODSCode = CStr(pressureDataTable.Rows(0).Item("ODSCode"))
-                branchAddress1 = CStr(pressureDataTable.Rows(0).Item("BranchAddress1"))
-                branchAddress2 = CStr(pressureDataTable.Rows(0).Item("BranchAddress2"))
-                branchAddress3 = CStr(pressureDataTable.Rows(0).Item("BranchAddress3"))
-                branchAddress4 = CStr(pressureDataTable.Rows(0).Item("BranchAddress4"))
-                branchPostcode = CStr(pressureDataTable.Rows(0).Item("BranchPostcode"))
-                branchEmail = CStr(pressureDataTable.Rows(0).Item("BranchEmail"))
-                branchPhone = CStr(pressureDataTable.Rows(0).Item("BranchPhone"))
+                optomUserAccountID = defaultValuesTable.Rows(0).Item("OptomUserAccountID")
+                branchName = CStr(defaultValuesTable.Rows(0).Item("BranchName"))
+                ODSCode = CStr(defaultValuesTable.Rows(0).Item("ODSCode"))
+                branchAddress1 = CStr(defaultValuesTable.Rows(0).Item("BranchAddress1"))
+                branchAddress2 = CStr(defaultValuesTable.Rows(0).Item("BranchAddress2"))
+                branchAddress3 = CStr(defaultValuesTable.Rows(0).Item("BranchAddress3"))
+                branchAddress4 = CStr(defaultValuesTable.Rows(0).Item("BranchAddress4"))
+                branchPostcode = CStr(defaultValuesTable.Rows(0).Item("BranchPostcode"))
+                branchEmail = CStr(defaultValuesTable.Rows(0).Item("BranchEmail"))
+                branchPhone = CStr(defaultValuesTable.Rows(0).Item("BranchPhone"))
 
                 'GP Details
-                txtGPTitle.Text = CStr(pressureDataTable.Rows(0).Item("GPTitle"))
-                txtGPForename.Text = CStr(pressureDataTable.Rows(0).Item("GPForename"))
-                txtGPSurname.Text = CStr(pressureDataTable.Rows(0).Item("GPSurname"))
-                txtGPPractice.Text = CStr(pressureDataTable.Rows(0).Item("GPIdentifier"))
+                txtGPTitle.Text = CStr(defaultValuesTable.Rows(0).Item("GPTitle"))
+                txtGPForename.Text = CStr(defaultValuesTable.Rows(0).Item("GPForename"))
+                txtGPSurname.Text = CStr(defaultValuesTable.Rows(0).Item("GPSurname"))
+                txtGPPractice.Text = CStr(defaultValuesTable.Rows(0).Item("GPIdentifier"))
 
                 'Equipment
-                If IsDBNull(pressureDataTable.Rows(0).Item("PressureDateTime")) Then
+                If IsDBNull(defaultValuesTable.Rows(0).Item("PressureDateTime")) Then
                     txtPressuresDate.Text = ""
                 Else
                     ' This date includes a 24-hour time, unlike the other dates on the form.
-                    txtPressuresDate.Text = CDate(pressureDataTable.Rows(0).Item("PressureDateTime")).ToString("dd-MMM-yyyy HH:mm:ss")
+                    txtPressuresDate.Text = CDate(defaultValuesTable.Rows(0).Item("PressureDateTime")).ToString("dd-MMM-yyyy HH:mm:ss")
                 End If
 
-                txtEquipmentDescription.Text = CStr(pressureDataTable.Rows(0).Item("EquipmentDescription"))
+                txtEquipmentDescription.Text = CStr(defaultValuesTable.Rows(0).Item("EquipmentDescription"))
 
                 ' Each pressure reading is shown as stored, or left blank when null, with no
                 ' numeric formatting.
-                If IsDBNull(pressureDataTable.Rows(0).Item("LeftPressure")) Then
+                If IsDBNull(defaultValuesTable.Rows(0).Item("LeftPressure")) Then
                     txtLeftOverall.Text = ""
                 Else
-                    txtLeftOverall.Text = CStr(pressureDataTable.Rows(0).Item("LeftPressure"))
+                    txtLeftOverall.Text = CStr(defaultValuesTable.Rows(0).Item("LeftPressure"))
                 End If
 
-                If IsDBNull(pressureDataTable.Rows(0).Item("LeftPressure1")) Then
+                If IsDBNull(defaultValuesTable.Rows(0).Item("LeftPressure1")) Then
                     txtLeft1.Text = ""
                 Else
-                    txtLeft1.Text = CStr(pressureDataTable.Rows(0).Item("LeftPressure1"))
+                    txtLeft1.Text = CStr(defaultValuesTable.Rows(0).Item("LeftPressure1"))
                 End If
 
-                If IsDBNull(pressureDataTable.Rows(0).Item("LeftPressure2")) Then
+                If IsDBNull(defaultValuesTable.Rows(0).Item("LeftPressure2")) Then
                     txtLeft2.Text = ""
                 Else
-                    txtLeft2.Text = CStr(pressureDataTable.Rows(0).Item("LeftPressure2"))
+                    txtLeft2.Text = CStr(defaultValuesTable.Rows(0).Item("LeftPressure2"))
                 End If
 
-                If IsDBNull(pressureDataTable.Rows(0).Item("LeftPressure3")) Then
+                If IsDBNull(defaultValuesTable.Rows(0).Item("LeftPressure3")) Then
                     txtLeft3.Text = ""
                 Else
-                    txtLeft3.Text = CStr(pressureDataTable.Rows(0).Item("LeftPressure3"))
+                    txtLeft3.Text = CStr(defaultValuesTable.Rows(0).Item("LeftPressure3"))
                 End If
 
-                If IsDBNull(pressureDataTable.Rows(0).Item("RightPressure")) Then
+                If IsDBNull(defaultValuesTable.Rows(0).Item("RightPressure")) Then
                     txtRightOverall.Text = ""
                 Else
-                    txtRightOverall.Text = CStr(pressureDataTable.Rows(0).Item("RightPressure"))
+                    txtRightOverall.Text = CStr(defaultValuesTable.Rows(0).Item("RightPressure"))
                 End If
 
-                If IsDBNull(pressureDataTable.Rows(0).Item("RightPressure1")) Then
+                If IsDBNull(defaultValuesTable.Rows(0).Item("RightPressure1")) Then
                     txtRight1.Text = ""
                 Else
-                    txtRight1.Text = CStr(pressureDataTable.Rows(0).Item("RightPressure1"))
+                    txtRight1.Text = CStr(defaultValuesTable.Rows(0).Item("RightPressure1"))
                 End If
 
-                If IsDBNull(pressureDataTable.Rows(0).Item("RightPressure2")) Then
+                If IsDBNull(defaultValuesTable.Rows(0).Item("RightPressure2")) Then
                     txtRight2.Text = ""
                 Else
-                    txtRight2.Text = CStr(pressureDataTable.Rows(0).Item("RightPressure2"))
+                    txtRight2.Text = CStr(defaultValuesTable.Rows(0).Item("RightPressure2"))
                 End If
 
-                If IsDBNull(pressureDataTable.Rows(0).Item("RightPressure3")) Then
+                If IsDBNull(defaultValuesTable.Rows(0).Item("RightPressure3")) Then
                     txtRight3.Text = ""
                 Else
-                    txtRight3.Text = CStr(pressureDataTable.Rows(0).Item("RightPressure3"))
+                    txtRight3.Text = CStr(defaultValuesTable.Rows(0).Item("RightPressure3"))
                 End If
 
-                txtLPinhole.Text = CStr(pressureDataTable.Rows(0).Item("LeftPinhole"))
-                txtRPinhole.Text = CStr(pressureDataTable.Rows(0).Item("RightPinhole"))
+                txtLPinhole.Text = CStr(defaultValuesTable.Rows(0).Item("LeftPinhole"))
+                txtRPinhole.Text = CStr(defaultValuesTable.Rows(0).Item("RightPinhole"))
 
                 'Link GP Details
-                txtGPAddress1.Text = CStr(pressureDataTable.Rows(0).Item("GPAddress1"))
-                txtGPAddress2.Text = CStr(pressureDataTable.Rows(0).Item("GPAddress2"))
-                txtGPAddress3.Text = CStr(pressureDataTable.Rows(0).Item("GPAddress3"))
-                txtGPAddress4.Text = CStr(pressureDataTable.Rows(0).Item("GPAddress4"))
-                txtGPPostcode.Text = CStr(pressureDataTable.Rows(0).Item("GPPostcode"))
-                txtGPEmail.Text = CStr(pressureDataTable.Rows(0).Item("GPEmail"))
-                txtGPPhone.Text = CStr(pressureDataTable.Rows(0).Item("GPPhone"))
+                txtGPAddress1.Text = CStr(defaultValuesTable.Rows(0).Item("GPAddress1"))
+                txtGPAddress2.Text = CStr(defaultValuesTable.Rows(0).Item("GPAddress2"))
+                txtGPAddress3.Text = CStr(defaultValuesTable.Rows(0).Item("GPAddress3"))
+                txtGPAddress4.Text = CStr(defaultValuesTable.Rows(0).Item("GPAddress4"))
+                txtGPPostcode.Text = CStr(defaultValuesTable.Rows(0).Item("GPPostcode"))
+                txtGPEmail.Text = CStr(defaultValuesTable.Rows(0).Item("GPEmail"))
+                txtGPPhone.Text = CStr(defaultValuesTable.Rows(0).Item("GPPhone"))
 
-                txtPreviousLVA.Text = CStr(pressureDataTable.Rows(0).Item("PreviousLVA"))
-                txtPreviousRVA.Text = CStr(pressureDataTable.Rows(0).Item("PreviousRVA"))
+                txtPreviousLVA.Text = CStr(defaultValuesTable.Rows(0).Item("PreviousLVA"))
+                txtPreviousRVA.Text = CStr(defaultValuesTable.Rows(0).Item("PreviousRVA"))
                 ' One previous prescription date fills both the left and right VA date boxes. When
                 ' it is null, both boxes keep whatever text they already had.
-                If Not IsDBNull(pressureDataTable.Rows(0).Item("PreviousRXDate")) Then
-                    txtPreviousLVADate.Text = CDate(pressureDataTable.Rows(0).Item("PreviousRXDate")).ToString("dd-MMM-yyyy")
-                    txtPreviousRVADate.Text = CDate(pressureDataTable.Rows(0).Item("PreviousRXDate")).ToString("dd-MMM-yyyy")
+                If Not IsDBNull(defaultValuesTable.Rows(0).Item("PreviousRXDate")) Then
+                    txtPreviousLVADate.Text = CDate(defaultValuesTable.Rows(0).Item("PreviousRXDate")).ToString("dd-MMM-yyyy")
+                    txtPreviousRVADate.Text = CDate(defaultValuesTable.Rows(0).Item("PreviousRXDate")).ToString("dd-MMM-yyyy")
                 End If
                 ' These combos are filled from the row only when they are blank, ignoring spaces,
                 ' so a value already there survives a reload. Both VA measures come from the same
                 ' VAMeasure column.
                 If cmbRVAMeasure.Text.Replace(" ", "") = "" Then
-                    cmbRVAMeasure.Text = pressureDataTable.Rows(0).Item("VAMeasure")
+                    cmbRVAMeasure.Text = defaultValuesTable.Rows(0).Item("VAMeasure")
                 End If
                 If cmbLVAMeasure.Text.Replace(" ", "") = "" Then
-                    cmbLVAMeasure.Text = pressureDataTable.Rows(0).Item("VAMeasure")
+                    cmbLVAMeasure.Text = defaultValuesTable.Rows(0).Item("VAMeasure")
                 End If
                 If cmbFieldsInstrument.Text.Replace(" ", "") = "" Then
-                    cmbFieldsInstrument.Text = pressureDataTable.Rows(0).Item("FieldsEquipment")
+                    cmbFieldsInstrument.Text = defaultValuesTable.Rows(0).Item("FieldsEquipment")
                 End If
 
                 ' Disc appearance is taken from the notes only if the box is blank. The text after
@@ -392,13 +392,13 @@ Partial Public Class Referral
                 ' example, "Disc Appearance: pink, healthy" followed by a line break gives "pink,
                 ' healthy". With no line break after the marker, the rest of the notes is kept.
                 If txtRDiscAppearance.Text.Replace(" ", "") = "" Then
-                    Dim tempAINotes As String = ""
-                    If CStr(pressureDataTable.Rows(0).Item("RightNotes")).Contains("Disc Appearance:") Then
+                    Dim discAppearance As String = ""
+                    If CStr(defaultValuesTable.Rows(0).Item("RightNotes")).Contains("Disc Appearance:") Then
                         Dim sSearch() As String = {"Disc Appearance:"}
                         Dim parts() As String
                         Dim sSearchSecond As String = ""
                         Dim sSearchEnd As String
-                        parts = CStr(pressureDataTable.Rows(0).Item("RightNotes")).Split(sSearch, 2, StringSplitOptions.None)
+                        parts = CStr(defaultValuesTable.Rows(0).Item("RightNotes")).Split(sSearch, 2, StringSplitOptions.None)
                         If parts.Count > 1 Then
                             Dim textToSearch As String = parts(1)
                             sSearchEnd = System.Environment.NewLine
@@ -408,7 +408,7 @@ Partial Public Class Referral
                             If p2 = -1 Then p2 = textToSearch.Length
 
                             If p1 > -1 AndAlso p2 > -1 Then
-                                tempAINotes = Mid(textToSearch, p1 + sSearchSecond.Length + 1, p2 - p1 - sSearchSecond.Length)
+                                discAppearance = Mid(textToSearch, p1 + sSearchSecond.Length + 1, p2 - p1 - sSearchSecond.Length)
 
                             End If
 
@@ -416,18 +416,18 @@ Partial Public Class Referral
 
                     End If
                     ' Only spaces are trimmed; tabs and other whitespace are kept.
-                    txtRDiscAppearance.Text = tempAINotes.TrimStart(" ").TrimEnd(" ")
+                    txtRDiscAppearance.Text = discAppearance.TrimStart(" ").TrimEnd(" ")
                 End If
 
                 ' Same extraction as the right disc appearance, using LeftNotes.
                 If txtLDiscAppearance.Text.Replace(" ", "") = "" Then
-                    Dim tempAINotes As String = ""
-                    If CStr(pressureDataTable.Rows(0).Item("LeftNotes")).Contains("Disc Appearance:") Then
+                    Dim discAppearance As String = ""
+                    If CStr(defaultValuesTable.Rows(0).Item("LeftNotes")).Contains("Disc Appearance:") Then
                         Dim sSearch() As String = {"Disc Appearance:"}
                         Dim parts() As String
                         Dim sSearchSecond As String = ""
                         Dim sSearchEnd As String
-                        parts = CStr(pressureDataTable.Rows(0).Item("LeftNotes")).Split(sSearch, 2, StringSplitOptions.None)
+                        parts = CStr(defaultValuesTable.Rows(0).Item("LeftNotes")).Split(sSearch, 2, StringSplitOptions.None)
                         If parts.Count > 1 Then
                             Dim textToSearch As String = parts(1)
                             sSearchEnd = System.Environment.NewLine
@@ -437,23 +437,23 @@ Partial Public Class Referral
                             If p2 = -1 Then p2 = textToSearch.Length
 
                             If p1 > -1 AndAlso p2 > -1 Then
-                                tempAINotes = Mid(textToSearch, p1 + sSearchSecond.Length + 1, p2 - p1 - sSearchSecond.Length)
+                                discAppearance = Mid(textToSearch, p1 + sSearchSecond.Length + 1, p2 - p1 - sSearchSecond.Length)
 
                             End If
 
                         End If
 
                     End If
-                    txtLDiscAppearance.Text = tempAINotes.TrimStart(" ").TrimEnd(" ")
+                    txtLDiscAppearance.Text = discAppearance.TrimStart(" ").TrimEnd(" ")
                 End If
 
                 ' CR and LF are each replaced with a space before the NewLine replace runs, so a
                 ' CRLF pair becomes two spaces. For example, "a" CRLF "b" becomes "a  b".
-                AILeft = pressureDataTable.Rows(0).Item("LeftNotes").ToString.Replace(Chr(10), " ").Replace(Chr(13), " ").Replace(System.Environment.NewLine, " ")
-                AIRight = pressureDataTable.Rows(0).Item("RightNotes").ToString.Replace(Chr(10), " ").Replace(Chr(13), " ").Replace(System.Environment.NewLine, " ")
+                AILeft = defaultValuesTable.Rows(0).Item("LeftNotes").ToString.Replace(Chr(10), " ").Replace(Chr(13), " ").Replace(System.Environment.NewLine, " ")
+                AIRight = defaultValuesTable.Rows(0).Item("RightNotes").ToString.Replace(Chr(10), " ").Replace(Chr(13), " ").Replace(System.Environment.NewLine, " ")
                 ' AIOther joins eight columns with single spaces, and only here are double quotes
                 ' removed.
-                AIOther = (pressureDataTable.Rows(0).Item("ReasonForVisit").ToString & " " & pressureDataTable.Rows(0).Item("GeneralHealth").ToString & " " & pressureDataTable.Rows(0).Item("OcularHistory").ToString & " " & pressureDataTable.Rows(0).Item("FamilyHistory").ToString & " " & pressureDataTable.Rows(0).Item("Medication").ToString & " " & pressureDataTable.Rows(0).Item("PrescriptionNotes").ToString & " " & pressureDataTable.Rows(0).Item("ExamOutcome").ToString & " " & pressureDataTable.Rows(0).Item("DispensingNotes").ToString).Replace(Chr(10), " ").Replace(Chr(13), " ").Replace(System.Environment.NewLine, " ").Replace(Chr(34), "")
+                AIOther = (defaultValuesTable.Rows(0).Item("ReasonForVisit").ToString & " " & defaultValuesTable.Rows(0).Item("GeneralHealth").ToString & " " & defaultValuesTable.Rows(0).Item("OcularHistory").ToString & " " & defaultValuesTable.Rows(0).Item("FamilyHistory").ToString & " " & defaultValuesTable.Rows(0).Item("Medication").ToString & " " & defaultValuesTable.Rows(0).Item("PrescriptionNotes").ToString & " " & defaultValuesTable.Rows(0).Item("ExamOutcome").ToString & " " & defaultValuesTable.Rows(0).Item("DispensingNotes").ToString).Replace(Chr(10), " ").Replace(Chr(13), " ").Replace(System.Environment.NewLine, " ").Replace(Chr(34), "")
 
                 'decode AI notes as much as possible
                 AILeft = GetPrintableChars(AILeft)
@@ -481,7 +481,7 @@ Partial Public Class Referral
                 End If
 
                 ' The table is disposed only when a row was found.
-                pressureDataTable.Dispose()
+                defaultValuesTable.Dispose()
 
                 'load other default values
 
