@@ -46,9 +46,9 @@ Partial Public Class Referral
 
                 'Build JSON notes file for auditing purposes and API method calling
 
-                Dim strNotes As String = "{" & Chr(10) & Chr(9)
-                strNotes &= Chr(34) & "referralID" & Chr(34) & " : " & Chr(34) & serviceGUID & Chr(34) & Chr(10) & Chr(9)
-                strNotes &= "}" & Chr(10) & Chr(9)
+                Dim strNotes As String = "{" & vbLf & vbTab
+                strNotes &= ControlChars.Quote & "referralID" & ControlChars.Quote & " : " & ControlChars.Quote & serviceGUID & ControlChars.Quote & vbLf & vbTab
+                strNotes &= "}" & vbLf & vbTab
 
                 ' SelectedValue is read here only after ValueMember has been put back to
                 ' "NHSSupplierID" above, so the cases compare against supplier numbers 1 to 7. Any
@@ -57,9 +57,6 @@ Partial Public Class Referral
                 Select Case cmbSupplier.SelectedValue
                     Case 1
                         'Cinapsis
-                        Dim JSONPOST As Byte()
-                        JSONPOST = System.Text.UnicodeEncoding.UTF8.GetBytes(strNotes)
-
                         Dim strParameters As String = ""
                         ' With no status endpoint configured, the general API endpoint is used as
                         ' it stands, with no GUID substituted.
@@ -134,8 +131,6 @@ Partial Public Class Referral
 
                     Case 3
                         'EVONNECT
-                        Dim JSONPOST As Byte() = System.Text.UnicodeEncoding.UTF8.GetBytes(strNotes)
-
                         Dim strParameters As String = ""
                         If statusEndpoint = "" Then
                             strParameters = apiEndpoint
@@ -164,8 +159,6 @@ Partial Public Class Referral
 
                     Case 4
                         'Eye-V
-                        Dim JSONPOST As Byte() = System.Text.UnicodeEncoding.UTF8.GetBytes(strNotes)
-
                         Dim strParameters As String = ""
                         If statusEndpoint = "" Then
                             strParameters = apiEndpoint
@@ -197,8 +190,6 @@ Partial Public Class Referral
 
                     Case 5
                         'Rego
-                        Dim JSONPOST As Byte() = System.Text.UnicodeEncoding.UTF8.GetBytes(strNotes)
-
                         Dim strParameters As String = ""
                         If statusEndpoint = "" Then
                             strParameters = apiEndpoint
@@ -227,8 +218,6 @@ Partial Public Class Referral
 
                     Case 6
                         'Optimed Radius (live)
-                        Dim JSONPOST As Byte() = System.Text.UnicodeEncoding.UTF8.GetBytes(strNotes)
-
                         Dim strParameters As String = ""
                         If statusEndpoint = "" Then
                             strParameters = apiEndpoint
@@ -257,8 +246,6 @@ Partial Public Class Referral
 
                     Case 7
                         'Optimed Radius (test)
-                        Dim JSONPOST As Byte() = System.Text.UnicodeEncoding.UTF8.GetBytes(strNotes)
-
                         Dim strParameters As String = ""
                         If statusEndpoint = "" Then
                             strParameters = apiEndpoint
@@ -290,7 +277,7 @@ Partial Public Class Referral
                 MessageBox.Show("The referral has not yet been submitted.", "Referral Not Submitted", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         Catch ex As Exception
-            MessageBox.Show("An unexpected error occurred when attempting to retrieve a referral status. Please try again, or if the error persists, contact cydeTo support for assistance." & Chr(10) & Chr(10) & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("An unexpected error occurred when attempting to retrieve a referral status. Please try again, or if the error persists, contact cydeTo support for assistance." & vbLf & vbLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
             ' After any failure during the status check the form is closed rather than left in a
             ' partly updated state.
             Me.Close()
@@ -344,14 +331,14 @@ Partial Public Class Referral
 
                     Select Case cmbSupplier.SelectedValue
                         Case 1 'Cinapsis
-                            Dim ReturnJSON As String = HTTPGETCinapsisPDF(New Uri(apiEndpoint), apiKey)
+                            Dim responseJSON As String = HTTPGETCinapsisPDF(New Uri(apiEndpoint), apiKey)
                             ' This is a plain text search for the quoted key, not a JSON parse.
                             ' The key must appear with its quotes for the response to count as
                             ' containing a URL.
-                            If ReturnJSON.Contains("""url""") Then
+                            If responseJSON.Contains("""url""") Then
                                 ' Every double quote is removed, so the URL is used without the
                                 ' quotes around the value.
-                                Dim strPDFURL As String = GetValueFromJSON(ReturnJSON, "url").Replace(Chr(34), "")
+                                Dim strPDFURL As String = GetValueFromJSON(responseJSON, "url").Replace(ControlChars.Quote, "")
                                 ' The suggested name joins forename, surname and today's
                                 ' eight-digit year-month-day stamp, for example "Referral Jane
                                 ' Smith 20000101.pdf".
@@ -363,95 +350,95 @@ Partial Public Class Referral
                                     HTTPGETCinapsisDownloadPDF(New Uri(strPDFURL), apiKey, sfdPDF.FileName)
                                     MessageBox.Show("PDF downloaded successfully.", "PDF Download Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 End If
-                            ElseIf ReturnJSON.Contains("""errorVerbose""") Then
-                                MessageBox.Show(GetValueFromJSON(ReturnJSON, "errorVerbose").Replace(Chr(34), ""), "Could Not Download PDF", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            ElseIf responseJSON.Contains("""errorVerbose""") Then
+                                MessageBox.Show(GetValueFromJSON(responseJSON, "errorVerbose").Replace(ControlChars.Quote, ""), "Could Not Download PDF", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Else
                                 MessageBox.Show("There is currently no PDF document available for this referral.", "No PDF Available", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             End If
                         Case 2 'Opera
-                            Dim ReturnJSON As String = HTTPGETOperaPDF(New Uri(apiEndpoint), apiKey)
-                            If ReturnJSON.Contains("""url""") Then
-                                Dim strPDFURL As String = GetValueFromJSON(ReturnJSON, "url").Replace(Chr(34), "")
+                            Dim responseJSON As String = HTTPGETOperaPDF(New Uri(apiEndpoint), apiKey)
+                            If responseJSON.Contains("""url""") Then
+                                Dim strPDFURL As String = GetValueFromJSON(responseJSON, "url").Replace(ControlChars.Quote, "")
                                 sfdPDF.FileName = "Referral " & txtForename.Text & " " & txtSurname.Text & " " & Now.ToString("yyyyMMdd") & ".pdf"
                                 If sfdPDF.ShowDialog() = Windows.Forms.DialogResult.OK Then
                                     My.Computer.Network.DownloadFile(strPDFURL, sfdPDF.FileName)
                                     MessageBox.Show("PDF downloaded successfully.", "PDF Download Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 End If
-                            ElseIf ReturnJSON.Contains("""errorVerbose""") Then
-                                MessageBox.Show(GetValueFromJSON(ReturnJSON, "errorVerbose").Replace(Chr(34), ""), "Could Not Download PDF", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            ElseIf responseJSON.Contains("""errorVerbose""") Then
+                                MessageBox.Show(GetValueFromJSON(responseJSON, "errorVerbose").Replace(ControlChars.Quote, ""), "Could Not Download PDF", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Else
                                 MessageBox.Show("There is currently no PDF document available for this referral.", "No PDF Available", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             End If
                         Case 3 'EVONNECT
-                            Dim ReturnJSON As String = HTTPGETEVonnectPDF(New Uri(apiEndpoint), apiKey, apiVersion)
-                            If ReturnJSON.Contains("""url""") Then
-                                Dim strPDFURL As String = GetValueFromJSON(ReturnJSON, "url").Replace(Chr(34), "")
+                            Dim responseJSON As String = HTTPGETEVonnectPDF(New Uri(apiEndpoint), apiKey, apiVersion)
+                            If responseJSON.Contains("""url""") Then
+                                Dim strPDFURL As String = GetValueFromJSON(responseJSON, "url").Replace(ControlChars.Quote, "")
                                 sfdPDF.FileName = "Referral " & txtForename.Text & " " & txtSurname.Text & " " & Now.ToString("yyyyMMdd") & ".pdf"
                                 If sfdPDF.ShowDialog() = Windows.Forms.DialogResult.OK Then
                                     My.Computer.Network.DownloadFile(strPDFURL, sfdPDF.FileName)
                                     MessageBox.Show("PDF downloaded successfully.", "PDF Download Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 End If
-                            ElseIf ReturnJSON.Contains("""errorVerbose""") Then
-                                MessageBox.Show(GetValueFromJSON(ReturnJSON, "errorVerbose").Replace(Chr(34), ""), "Could Not Download PDF", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            ElseIf responseJSON.Contains("""errorVerbose""") Then
+                                MessageBox.Show(GetValueFromJSON(responseJSON, "errorVerbose").Replace(ControlChars.Quote, ""), "Could Not Download PDF", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Else
                                 MessageBox.Show("There is currently no PDF document available for this referral.", "No PDF Available", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             End If
                         Case 4 'Eye-V
-                            Dim ReturnJSON As String = HTTPGETEyeVPDF(New Uri(apiEndpoint), apiKey)
-                            If ReturnJSON.Contains("""url""") Then
-                                Dim strPDFURL As String = GetValueFromJSON(ReturnJSON, "url").Replace(Chr(34), "")
+                            Dim responseJSON As String = HTTPGETEyeVPDF(New Uri(apiEndpoint), apiKey)
+                            If responseJSON.Contains("""url""") Then
+                                Dim strPDFURL As String = GetValueFromJSON(responseJSON, "url").Replace(ControlChars.Quote, "")
                                 sfdPDF.FileName = "Referral " & txtForename.Text & " " & txtSurname.Text & " " & Now.ToString("yyyyMMdd") & ".pdf"
                                 If sfdPDF.ShowDialog() = Windows.Forms.DialogResult.OK Then
                                     My.Computer.Network.DownloadFile(strPDFURL, sfdPDF.FileName)
                                     MessageBox.Show("PDF downloaded successfully.", "PDF Download Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 End If
-                            ElseIf ReturnJSON.Contains("""errorVerbose""") Then
-                                MessageBox.Show(GetValueFromJSON(ReturnJSON, "errorVerbose").Replace(Chr(34), ""), "Could Not Download PDF", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            ElseIf responseJSON.Contains("""errorVerbose""") Then
+                                MessageBox.Show(GetValueFromJSON(responseJSON, "errorVerbose").Replace(ControlChars.Quote, ""), "Could Not Download PDF", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Else
                                 MessageBox.Show("There is currently no PDF document available for this referral.", "No PDF Available", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             End If
                         Case 5 'Rego
-                            Dim ReturnJSON As String = HTTPGETRegoPDF(New Uri(apiEndpoint), apiKey)
-                            If ReturnJSON.Contains("""url""") Then
-                                Dim strPDFURL As String = GetValueFromJSON(ReturnJSON, "url").Replace(Chr(34), "")
+                            Dim responseJSON As String = HTTPGETRegoPDF(New Uri(apiEndpoint), apiKey)
+                            If responseJSON.Contains("""url""") Then
+                                Dim strPDFURL As String = GetValueFromJSON(responseJSON, "url").Replace(ControlChars.Quote, "")
                                 sfdPDF.FileName = "Referral " & txtForename.Text & " " & txtSurname.Text & " " & Now.ToString("yyyyMMdd") & ".pdf"
                                 If sfdPDF.ShowDialog() = Windows.Forms.DialogResult.OK Then
                                     My.Computer.Network.DownloadFile(strPDFURL, sfdPDF.FileName)
                                     MessageBox.Show("PDF downloaded successfully.", "PDF Download Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 End If
-                            ElseIf ReturnJSON.Contains("""errorVerbose""") Then
-                                MessageBox.Show(GetValueFromJSON(ReturnJSON, "errorVerbose").Replace(Chr(34), ""), "Could Not Download PDF", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            ElseIf responseJSON.Contains("""errorVerbose""") Then
+                                MessageBox.Show(GetValueFromJSON(responseJSON, "errorVerbose").Replace(ControlChars.Quote, ""), "Could Not Download PDF", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Else
                                 MessageBox.Show("There is currently no PDF document available for this referral.", "No PDF Available", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             End If
                         Case 6 'Optimed Radius (live)
-                            Dim ReturnJSON As String = HTTPGETOptimedPDF(New Uri(apiEndpoint), apiKey, apiVersion)
+                            Dim responseJSON As String = HTTPGETOptimedPDF(New Uri(apiEndpoint), apiKey, apiVersion)
                             ' Only a response with "referralPdf" that is not exactly this compact
                             ' text takes the download branch; an error response shows its
                             ' errorVerbose, and the compact empty answer counts as "no PDF".
-                            If ReturnJSON.Contains("""referralPdf""") AndAlso ReturnJSON <> "{""referralPdf"":""""}" Then
-                                Dim strPDFURL As String = GetValueFromJSON(ReturnJSON, "referralPdf").Replace(Chr(34), "")
+                            If responseJSON.Contains("""referralPdf""") AndAlso responseJSON <> "{""referralPdf"":""""}" Then
+                                Dim strPDFURL As String = GetValueFromJSON(responseJSON, "referralPdf").Replace(ControlChars.Quote, "")
                                 sfdPDF.FileName = "Referral " & txtForename.Text & " " & txtSurname.Text & " " & Now.ToString("yyyyMMdd") & ".pdf"
                                 If sfdPDF.ShowDialog() = Windows.Forms.DialogResult.OK Then
                                     My.Computer.Network.DownloadFile(strPDFURL, sfdPDF.FileName)
                                     MessageBox.Show("PDF downloaded successfully.", "PDF Download Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 End If
-                            ElseIf ReturnJSON.Contains("""errorVerbose""") Then
-                                MessageBox.Show(GetValueFromJSON(ReturnJSON, "errorVerbose").Replace(Chr(34), ""), "Could Not Download PDF", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            ElseIf responseJSON.Contains("""errorVerbose""") Then
+                                MessageBox.Show(GetValueFromJSON(responseJSON, "errorVerbose").Replace(ControlChars.Quote, ""), "Could Not Download PDF", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Else
                                 MessageBox.Show("There is currently no PDF document available for this referral.", "No PDF Available", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             End If
                         Case 7 'Optimed Radius (test)
-                            Dim ReturnJSON As String = HTTPGETOptimedPDF(New Uri(apiEndpoint), apiKey, apiVersion)
-                            If ReturnJSON.Contains("""referralPdf""") AndAlso ReturnJSON <> "{""referralPdf"":""""}" Then
-                                Dim strPDFURL As String = GetValueFromJSON(ReturnJSON, "referralPdf").Replace(Chr(34), "")
+                            Dim responseJSON As String = HTTPGETOptimedPDF(New Uri(apiEndpoint), apiKey, apiVersion)
+                            If responseJSON.Contains("""referralPdf""") AndAlso responseJSON <> "{""referralPdf"":""""}" Then
+                                Dim strPDFURL As String = GetValueFromJSON(responseJSON, "referralPdf").Replace(ControlChars.Quote, "")
                                 sfdPDF.FileName = "Referral " & txtForename.Text & " " & txtSurname.Text & " " & Now.ToString("yyyyMMdd") & ".pdf"
                                 If sfdPDF.ShowDialog() = Windows.Forms.DialogResult.OK Then
                                     My.Computer.Network.DownloadFile(strPDFURL, sfdPDF.FileName)
                                     MessageBox.Show("PDF downloaded successfully.", "PDF Download Complete", MessageBoxButtons.OK, MessageBoxIcon.Information)
                                 End If
-                            ElseIf ReturnJSON.Contains("""errorVerbose""") Then
-                                MessageBox.Show(GetValueFromJSON(ReturnJSON, "errorVerbose").Replace(Chr(34), ""), "Could Not Download PDF", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                            ElseIf responseJSON.Contains("""errorVerbose""") Then
+                                MessageBox.Show(GetValueFromJSON(responseJSON, "errorVerbose").Replace(ControlChars.Quote, ""), "Could Not Download PDF", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             Else
                                 MessageBox.Show("There is currently no PDF document available for this referral.", "No PDF Available", MessageBoxButtons.OK, MessageBoxIcon.Information)
                             End If
@@ -463,7 +450,7 @@ Partial Public Class Referral
                 MessageBox.Show("The referral has not yet been submitted.", "Referral Not Submitted", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
         Catch ex As Exception
-            MessageBox.Show("An unexpected error occurred when attempting to download a PDF. Please try again, or if the error persists, contact cydeTo support for assistance." & Chr(10) & Chr(10) & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("An unexpected error occurred when attempting to download a PDF. Please try again, or if the error persists, contact cydeTo support for assistance." & vbLf & vbLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
             ' This restores ValueMember after an exception thrown while it pointed at another
             ' column. Without it, later reads of SelectedValue would return an endpoint or key
             ' instead of the supplier ID.
@@ -491,9 +478,9 @@ Partial Public Class Referral
 
         Try
             'Before we quit, check if there are unsaved changes; given opportunity to save if so
-            Dim blnSaveQ As New UnsavedChanges
+            Dim unsavedChangesForm As New UnsavedChanges
             If saveWarning = True Then
-                Select Case blnSaveQ.ShowDialog()
+                Select Case unsavedChangesForm.ShowDialog()
                     ' Cancel leaves the form open with its changes intact.
                     Case Windows.Forms.DialogResult.Cancel
                         'simply disregard the action
@@ -507,7 +494,7 @@ Partial Public Class Referral
                 Me.Close()
             End If
         Catch ex As Exception
-            MessageBox.Show("An unexpected error occurred when attempting to close the referral form. Please try again, or if the error persists, contact cydeTo support for assistance." & Chr(10) & Chr(10) & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            MessageBox.Show("An unexpected error occurred when attempting to close the referral form. Please try again, or if the error persists, contact cydeTo support for assistance." & vbLf & vbLf & ex.Message, "Error", MessageBoxButtons.OK, MessageBoxIcon.Information)
             Me.Close()
         End Try
 

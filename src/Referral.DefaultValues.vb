@@ -449,11 +449,11 @@ Partial Public Class Referral
 
                 ' CR and LF are each replaced with a space before the NewLine replace runs, so a
                 ' CRLF pair becomes two spaces. For example, "a" CRLF "b" becomes "a  b".
-                AILeft = defaultValuesTable.Rows(0).Item("LeftNotes").ToString.Replace(Chr(10), " ").Replace(Chr(13), " ").Replace(System.Environment.NewLine, " ")
-                AIRight = defaultValuesTable.Rows(0).Item("RightNotes").ToString.Replace(Chr(10), " ").Replace(Chr(13), " ").Replace(System.Environment.NewLine, " ")
+                AILeft = defaultValuesTable.Rows(0).Item("LeftNotes").ToString.Replace(vbLf, " ").Replace(vbCr, " ").Replace(System.Environment.NewLine, " ")
+                AIRight = defaultValuesTable.Rows(0).Item("RightNotes").ToString.Replace(vbLf, " ").Replace(vbCr, " ").Replace(System.Environment.NewLine, " ")
                 ' AIOther joins eight columns with single spaces, and only here are double quotes
                 ' removed.
-                AIOther = (defaultValuesTable.Rows(0).Item("ReasonForVisit").ToString & " " & defaultValuesTable.Rows(0).Item("GeneralHealth").ToString & " " & defaultValuesTable.Rows(0).Item("OcularHistory").ToString & " " & defaultValuesTable.Rows(0).Item("FamilyHistory").ToString & " " & defaultValuesTable.Rows(0).Item("Medication").ToString & " " & defaultValuesTable.Rows(0).Item("PrescriptionNotes").ToString & " " & defaultValuesTable.Rows(0).Item("ExamOutcome").ToString & " " & defaultValuesTable.Rows(0).Item("DispensingNotes").ToString).Replace(Chr(10), " ").Replace(Chr(13), " ").Replace(System.Environment.NewLine, " ").Replace(Chr(34), "")
+                AIOther = (defaultValuesTable.Rows(0).Item("ReasonForVisit").ToString & " " & defaultValuesTable.Rows(0).Item("GeneralHealth").ToString & " " & defaultValuesTable.Rows(0).Item("OcularHistory").ToString & " " & defaultValuesTable.Rows(0).Item("FamilyHistory").ToString & " " & defaultValuesTable.Rows(0).Item("Medication").ToString & " " & defaultValuesTable.Rows(0).Item("PrescriptionNotes").ToString & " " & defaultValuesTable.Rows(0).Item("ExamOutcome").ToString & " " & defaultValuesTable.Rows(0).Item("DispensingNotes").ToString).Replace(vbLf, " ").Replace(vbCr, " ").Replace(System.Environment.NewLine, " ").Replace(ControlChars.Quote, "")
 
                 'decode AI notes as much as possible
                 AILeft = GetPrintableChars(AILeft)
