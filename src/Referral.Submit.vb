@@ -101,21 +101,21 @@ Partial Public Class Referral
                         RDPrism *= -1
                     End If
                 End If
-                Dim LDPrismDo As Double = 0
+                Dim LDPrismVertical As Double = 0
                 If Len(txtLDPrism.Text) > 0 Then
                     ' The same text is read again with True for the vertical component. Text
                     ' containing "Do" is negated and later sent as "down". A positive value is
                     ' sent as "up".
-                    LDPrismDo = ExtractPrismValue(txtLDPrism.Text, True)
+                    LDPrismVertical = ExtractPrismValue(txtLDPrism.Text, True)
                     If txtLDPrism.Text.Contains("Do") Then
-                        LDPrismDo *= -1
+                        LDPrismVertical *= -1
                     End If
                 End If
-                Dim RDPrismDo As Double = 0
+                Dim RDPrismVertical As Double = 0
                 If Len(txtRDPrism.Text) > 0 Then
-                    RDPrismDo = ExtractPrismValue(txtRDPrism.Text, True)
+                    RDPrismVertical = ExtractPrismValue(txtRDPrism.Text, True)
                     If txtRDPrism.Text.Contains("Do") Then
-                        RDPrismDo *= -1
+                        RDPrismVertical *= -1
                     End If
                 End If
                 Dim LNPrism As Double = 0
@@ -132,18 +132,18 @@ Partial Public Class Referral
                         RNPrism *= -1
                     End If
                 End If
-                Dim LNPrismDo As Double = 0
+                Dim LNPrismVertical As Double = 0
                 If Len(txtLNPrism.Text) > 0 Then
-                    LNPrismDo = ExtractPrismValue(txtLNPrism.Text, True)
+                    LNPrismVertical = ExtractPrismValue(txtLNPrism.Text, True)
                     If txtLNPrism.Text.Contains("Do") Then
-                        LNPrismDo *= -1
+                        LNPrismVertical *= -1
                     End If
                 End If
-                Dim RNPrismDo As Double = 0
+                Dim RNPrismVertical As Double = 0
                 If Len(txtRNPrism.Text) > 0 Then
-                    RNPrismDo = ExtractPrismValue(txtRNPrism.Text, True)
+                    RNPrismVertical = ExtractPrismValue(txtRNPrism.Text, True)
                     If txtRNPrism.Text.Contains("Do") Then
-                        RNPrismDo *= -1
+                        RNPrismVertical *= -1
                     End If
                 End If
                 Dim LAdd As Decimal = 0
@@ -218,7 +218,7 @@ Partial Public Class Referral
                 End If
 
                 'format the additional info to send
-                Dim title As String = ""
+                Dim fullName As String = ""
                 ' The message is built as text. Each member ends with a comma and "\n\t" so that
                 ' optional members can be skipped freely. The dangling commas this leaves before a
                 ' closer are removed near the end. Text values are escaped through JSONText.
@@ -246,35 +246,35 @@ Partial Public Class Referral
                 JSONorig &= """name"" : {" & vbLf & vbTab
 
                 'title and forename
-                title = ""
-                ' title collects the full name: prefix, given and family names joined by single
+                fullName = ""
+                ' fullName collects the full name: prefix, given and family names joined by single
                 ' spaces. "Mrs", "Ann" and "Lee" give "Mrs Ann Lee". The guardian, referrer and GP
                 ' names below follow the same pattern.
                 If txtTitle.Text.Replace(" ", "") <> "" Then
                     JSONorig &= """prefix"" : """ & JSONText(txtTitle.Text) & """," & vbLf & vbTab
-                    title = txtTitle.Text
+                    fullName = txtTitle.Text
                 End If
                 If txtForename.Text.Replace(" ", "") <> "" Then
                     JSONorig &= """given"" : """ & JSONText(txtForename.Text) & """," & vbLf & vbTab
-                    If title = "" Then
-                        title = txtForename.Text
+                    If fullName = "" Then
+                        fullName = txtForename.Text
                     Else
-                        title = title.TrimEnd(" ") & " " & txtForename.Text
+                        fullName = fullName.TrimEnd(" ") & " " & txtForename.Text
                     End If
                 End If
 
                 'surname
                 If txtSurname.Text.Replace(" ", "") <> "" Then
                     JSONorig &= """family"" : """ & JSONText(txtSurname.Text) & """," & vbLf & vbTab
-                    If title = "" Then
-                        title = txtSurname.Text
+                    If fullName = "" Then
+                        fullName = txtSurname.Text
                     Else
-                        title = title.TrimEnd(" ") & " " & txtSurname.Text
+                        fullName = fullName.TrimEnd(" ") & " " & txtSurname.Text
                     End If
                 End If
 
                 'add full name
-                If title <> "" Then JSONorig &= """fullName"" : """ & JSONText(title) & """" & vbLf & vbTab
+                If fullName <> "" Then JSONorig &= """fullName"" : """ & JSONText(fullName) & """" & vbLf & vbTab
                 'end of patient name details
                 JSONorig &= "}," & vbLf & vbTab
 
@@ -337,32 +337,32 @@ Partial Public Class Referral
                     JSONorig &= """name"" : {" & vbLf & vbTab
 
                     'title and forename
-                    title = ""
+                    fullName = ""
                     If txtGuardianTitle.Text.Replace(" ", "") <> "" Then
                         JSONorig &= """prefix"" : """ & JSONText(txtGuardianTitle.Text) & """," & vbLf & vbTab
-                        title = txtGuardianTitle.Text
+                        fullName = txtGuardianTitle.Text
                     End If
                     If txtGuardianForename.Text.Replace(" ", "") <> "" Then
                         JSONorig &= """given"" : """ & JSONText(txtGuardianForename.Text) & """," & vbLf & vbTab
-                        If title = "" Then
-                            title = txtGuardianForename.Text
+                        If fullName = "" Then
+                            fullName = txtGuardianForename.Text
                         Else
-                            title = title.TrimEnd(" ") & " " & txtGuardianForename.Text
+                            fullName = fullName.TrimEnd(" ") & " " & txtGuardianForename.Text
                         End If
                     End If
 
                     'surname
                     If txtGuardianSurname.Text.Replace(" ", "") <> "" Then
                         JSONorig &= """family"" : """ & JSONText(txtGuardianSurname.Text) & """," & vbLf & vbTab
-                        If title = "" Then
-                            title = txtGuardianSurname.Text
+                        If fullName = "" Then
+                            fullName = txtGuardianSurname.Text
                         Else
-                            title = title.TrimEnd(" ") & " " & txtGuardianSurname.Text
+                            fullName = fullName.TrimEnd(" ") & " " & txtGuardianSurname.Text
                         End If
                     End If
 
                     'add full name
-                    If title <> "" Then JSONorig &= """fullName"" : """ & JSONText(title) & """" & vbLf & vbTab
+                    If fullName <> "" Then JSONorig &= """fullName"" : """ & JSONText(fullName) & """" & vbLf & vbTab
                     'end of guardian name block
                     JSONorig &= "}," & vbLf & vbTab
 
@@ -397,32 +397,32 @@ Partial Public Class Referral
                 JSONorig &= """name"" : {" & vbLf & vbTab
 
                 'title and forename
-                title = ""
+                fullName = ""
                 If txtOptomTitle.Text.Replace(" ", "") <> "" Then
                     JSONorig &= """prefix"" : """ & JSONText(txtOptomTitle.Text) & """," & vbLf & vbTab
-                    title = txtOptomTitle.Text
+                    fullName = txtOptomTitle.Text
                 End If
                 If txtOptomForename.Text.Replace(" ", "") <> "" Then
                     JSONorig &= """given"" : """ & JSONText(txtOptomForename.Text) & """," & vbLf & vbTab
-                    If title = "" Then
-                        title = txtOptomForename.Text
+                    If fullName = "" Then
+                        fullName = txtOptomForename.Text
                     Else
-                        title = title.TrimEnd(" ") & " " & txtOptomForename.Text
+                        fullName = fullName.TrimEnd(" ") & " " & txtOptomForename.Text
                     End If
                 End If
 
                 'surname
                 If txtOptomSurname.Text.Replace(" ", "") <> "" Then
                     JSONorig &= """family"" : """ & JSONText(txtOptomSurname.Text) & """," & vbLf & vbTab
-                    If title = "" Then
-                        title = txtOptomSurname.Text
+                    If fullName = "" Then
+                        fullName = txtOptomSurname.Text
                     Else
-                        title = title.TrimEnd(" ") & " " & txtOptomSurname.Text
+                        fullName = fullName.TrimEnd(" ") & " " & txtOptomSurname.Text
                     End If
                 End If
 
                 'add full name
-                If title <> "" Then JSONorig &= """fullName"" : """ & JSONText(title) & """" & vbLf & vbTab
+                If fullName <> "" Then JSONorig &= """fullName"" : """ & JSONText(fullName) & """" & vbLf & vbTab
                 'end of optom name block
                 JSONorig &= "}," & vbLf & vbTab
                 'add details of referring branch/practice branch
@@ -466,32 +466,32 @@ Partial Public Class Referral
                 JSONorig &= """name"" : {" & vbLf & vbTab
 
                 'title and forename
-                title = ""
+                fullName = ""
                 If txtGPTitle.Text.Replace(" ", "") <> "" Then
                     JSONorig &= """prefix"" : """ & JSONText(txtGPTitle.Text) & """," & vbLf & vbTab
-                    title = txtGPTitle.Text
+                    fullName = txtGPTitle.Text
                 End If
                 If txtGPForename.Text.Replace(" ", "") <> "" Then
                     JSONorig &= """given"" : """ & JSONText(txtGPForename.Text) & """," & vbLf & vbTab
-                    If title = "" Then
-                        title = txtGPForename.Text
+                    If fullName = "" Then
+                        fullName = txtGPForename.Text
                     Else
-                        title = title.TrimEnd(" ") & " " & txtGPForename.Text
+                        fullName = fullName.TrimEnd(" ") & " " & txtGPForename.Text
                     End If
                 End If
 
                 'surname
                 If txtGPSurname.Text.Replace(" ", "") <> "" Then
                     JSONorig &= """family"" : """ & JSONText(txtGPSurname.Text) & """," & vbLf & vbTab
-                    If title = "" Then
-                        title = txtGPSurname.Text
+                    If fullName = "" Then
+                        fullName = txtGPSurname.Text
                     Else
-                        title = title.TrimEnd(" ") & " " & txtGPSurname.Text
+                        fullName = fullName.TrimEnd(" ") & " " & txtGPSurname.Text
                     End If
                 End If
 
                 'add full name
-                If title <> "" Then JSONorig &= """fullName"" : """ & JSONText(title) & """" & vbLf & vbTab
+                If fullName <> "" Then JSONorig &= """fullName"" : """ & JSONText(fullName) & """" & vbLf & vbTab
                 'end of GP name block
                 JSONorig &= "}," & vbLf & vbTab
 
@@ -574,7 +574,7 @@ Partial Public Class Referral
                 If IsNumeric(txtLAxis.Text) Then JSONorig &= """axis"" : " & txtLAxis.Text & "," & vbLf & vbTab
 
                 'add prism values if either one exist (no need to send zeros)
-                If LNPrismDo <> 0 Or LNPrism <> 0 Then
+                If LNPrismVertical <> 0 Or LNPrism <> 0 Then
                     ' Only the non-zero components are written. A near prism of 0 horizontal and 1
                     ' up sends just "up" : 1.
                     JSONorig &= """nearPrism"" : {" & vbLf & vbTab
@@ -583,24 +583,24 @@ Partial Public Class Referral
                     ElseIf LNPrism < 0 Then
                         JSONorig &= """out"" : " & CStr(Math.Abs(LNPrism)).Replace(".00", "") & "," & vbLf & vbTab
                     End If
-                    If LNPrismDo > 0 Then
-                        JSONorig &= """up"" : " & CStr(Math.Abs(LNPrismDo)).Replace(".00", "") & "," & vbLf & vbTab
-                    ElseIf LNPrismDo < 0 Then
-                        JSONorig &= """down"" : " & CStr(Math.Abs(LNPrismDo)).Replace(".00", "") & "," & vbLf & vbTab
+                    If LNPrismVertical > 0 Then
+                        JSONorig &= """up"" : " & CStr(Math.Abs(LNPrismVertical)).Replace(".00", "") & "," & vbLf & vbTab
+                    ElseIf LNPrismVertical < 0 Then
+                        JSONorig &= """down"" : " & CStr(Math.Abs(LNPrismVertical)).Replace(".00", "") & "," & vbLf & vbTab
                     End If
                     JSONorig &= "}," & vbLf & vbTab
                 End If
-                If LDPrismDo <> 0 Or LDPrism <> 0 Then
+                If LDPrismVertical <> 0 Or LDPrism <> 0 Then
                     JSONorig &= """distancePrism"" : {" & vbLf & vbTab
                     If LDPrism > 0 Then
                         JSONorig &= """in"" : " & CStr(Math.Abs(LDPrism)).Replace(".00", "") & "," & vbLf & vbTab
                     ElseIf LDPrism < 0 Then
                         JSONorig &= """out"" : " & CStr(Math.Abs(LDPrism)).Replace(".00", "") & "," & vbLf & vbTab
                     End If
-                    If LDPrismDo > 0 Then
-                        JSONorig &= """up"" : " & CStr(Math.Abs(LDPrismDo)).Replace(".00", "") & "," & vbLf & vbTab
-                    ElseIf LDPrismDo < 0 Then
-                        JSONorig &= """down"" : " & CStr(Math.Abs(LDPrismDo)).Replace(".00", "") & "," & vbLf & vbTab
+                    If LDPrismVertical > 0 Then
+                        JSONorig &= """up"" : " & CStr(Math.Abs(LDPrismVertical)).Replace(".00", "") & "," & vbLf & vbTab
+                    ElseIf LDPrismVertical < 0 Then
+                        JSONorig &= """down"" : " & CStr(Math.Abs(LDPrismVertical)).Replace(".00", "") & "," & vbLf & vbTab
                     End If
                     JSONorig &= "}," & vbLf & vbTab
                 End If
@@ -625,31 +625,31 @@ Partial Public Class Referral
                 If IsNumeric(txtRAxis.Text) Then JSONorig &= """axis"" : " & txtRAxis.Text & "," & vbLf & vbTab
 
                 'add prism values if either one exist
-                If RNPrismDo <> 0 Or RNPrism <> 0 Then
+                If RNPrismVertical <> 0 Or RNPrism <> 0 Then
                     JSONorig &= """nearPrism"" : {" & vbLf & vbTab
                     If RNPrism > 0 Then
                         JSONorig &= """in"" : " & CStr(Math.Abs(RNPrism)).Replace(".00", "") & "," & vbLf & vbTab
                     ElseIf RNPrism < 0 Then
                         JSONorig &= """out"" : " & CStr(Math.Abs(RNPrism)).Replace(".00", "") & "," & vbLf & vbTab
                     End If
-                    If RNPrismDo > 0 Then
-                        JSONorig &= """up"" : " & CStr(Math.Abs(RNPrismDo)).Replace(".00", "") & "," & vbLf & vbTab
-                    ElseIf RNPrismDo < 0 Then
-                        JSONorig &= """down"" : " & CStr(Math.Abs(RNPrismDo)).Replace(".00", "") & "," & vbLf & vbTab
+                    If RNPrismVertical > 0 Then
+                        JSONorig &= """up"" : " & CStr(Math.Abs(RNPrismVertical)).Replace(".00", "") & "," & vbLf & vbTab
+                    ElseIf RNPrismVertical < 0 Then
+                        JSONorig &= """down"" : " & CStr(Math.Abs(RNPrismVertical)).Replace(".00", "") & "," & vbLf & vbTab
                     End If
                     JSONorig &= "}," & vbLf & vbTab
                 End If
-                If RDPrismDo <> 0 Or RDPrism <> 0 Then
+                If RDPrismVertical <> 0 Or RDPrism <> 0 Then
                     JSONorig &= """distancePrism"" : {" & vbLf & vbTab
                     If RDPrism > 0 Then
                         JSONorig &= """in"" : " & CStr(Math.Abs(RDPrism)).Replace(".00", "") & "," & vbLf & vbTab
                     ElseIf RDPrism < 0 Then
                         JSONorig &= """out"" : " & CStr(Math.Abs(RDPrism)).Replace(".00", "") & "," & vbLf & vbTab
                     End If
-                    If RDPrismDo > 0 Then
-                        JSONorig &= """up"" : " & CStr(Math.Abs(RDPrismDo)).Replace(".00", "") & "," & vbLf & vbTab
-                    ElseIf RDPrismDo < 0 Then
-                        JSONorig &= """down"" : " & CStr(Math.Abs(RDPrismDo)).Replace(".00", "") & "," & vbLf & vbTab
+                    If RDPrismVertical > 0 Then
+                        JSONorig &= """up"" : " & CStr(Math.Abs(RDPrismVertical)).Replace(".00", "") & "," & vbLf & vbTab
+                    ElseIf RDPrismVertical < 0 Then
+                        JSONorig &= """down"" : " & CStr(Math.Abs(RDPrismVertical)).Replace(".00", "") & "," & vbLf & vbTab
                     End If
                     JSONorig &= "}," & vbLf & vbTab
                 End If
