@@ -171,8 +171,8 @@ Partial Public Class Referral
             ' The referral's user is optomUserAccountID, while LastUpdatedBy below takes
             ' glUserAccountID. These are two separate values and may differ.
             adp.SelectCommand.Parameters.AddWithValue("@UserAccountID", optomUserAccountID)
-            adp.SelectCommand.Parameters.AddWithValue("@LeftVAMeasure", CStr(cmbLVAMeasure.Text))
-            adp.SelectCommand.Parameters.AddWithValue("@RightVAMeasure", CStr(cmbRVAMeasure.Text))
+            adp.SelectCommand.Parameters.AddWithValue("@LeftVAMeasure", cmbLVAMeasure.Text)
+            adp.SelectCommand.Parameters.AddWithValue("@RightVAMeasure", cmbRVAMeasure.Text)
             ' SelectedValue is Nothing when no item is selected or the list is unbound. In that
             ' case null is sent instead of a key.
             If IsNothing(cmbUrgency.SelectedValue) Then
