@@ -12,20 +12,20 @@ Public Class Maintenance
     Private doUpdate As Boolean = False
 
     ''' <summary>
-    ''' There are two adapters and two tables per list. The ones ending in 1 feed the combo columns
+    ''' There are two adapters and two tables per list. The Column ones feed the combo columns
     ''' in dgvComputerDefaults, and the others feed the standalone comboboxes. Every add, rename or
     ''' delete refills both tables so the two stay in step.
     ''' </summary>
     Private fieldsEquipmentAdapter As New SqlClient.SqlDataAdapter
-    Private fieldsEquipmentAdapter1 As New SqlClient.SqlDataAdapter
+    Private fieldsEquipmentColumnAdapter As New SqlClient.SqlDataAdapter
     Private VAMeasureAdapter As New SqlClient.SqlDataAdapter
-    Private VAMeasureAdapter1 As New SqlClient.SqlDataAdapter
+    Private VAMeasureColumnAdapter As New SqlClient.SqlDataAdapter
     Private computerAdapter As New SqlClient.SqlDataAdapter
 
     Private fieldsEquipmentTable As New DataTable
-    Private fieldsEquipmentTable1 As New DataTable
+    Private fieldsEquipmentColumnTable As New DataTable
     Private VAMeasureTable As New DataTable
-    Private VAMeasureTable1 As New DataTable
+    Private VAMeasureColumnTable As New DataTable
     Private computerTable As New DataTable
 
     ''' <summary>
@@ -60,22 +60,22 @@ Public Class Maintenance
 
     Private Sub CloseForm()
         Try
-            ' CanClose ends up True when any grid's current row holds an edit not yet committed.
-            ' The form closes only while it stays False.
-            Dim CanClose As Boolean = False
+            ' uncommittedChanges ends up True when any grid's current row holds an edit not yet
+            ' committed. The form closes only while it stays False.
+            Dim uncommittedChanges As Boolean = False
 
             ' ### Check that there are no uncommitted changes to the grids before closing ###
             If dgvVAMeasures.IsCurrentRowDirty Then
-                CanClose = True
+                uncommittedChanges = True
             End If
             If dgvFieldsEquipment.IsCurrentRowDirty Then
-                CanClose = True
+                uncommittedChanges = True
             End If
             If dgvComputerDefaults.IsCurrentRowDirty Then
-                CanClose = True
+                uncommittedChanges = True
             End If
 
-            If (Not CanClose) Then
+            If (Not uncommittedChanges) Then
                 ' The shared adapters, tables and comboboxes are disposed before closing, so
                 ' nothing may use them after this point.
                 cmbComputers.Dispose()
@@ -84,14 +84,14 @@ Public Class Maintenance
                 colVAMeasureID.Dispose()
                 colFieldsEquipmentID.Dispose()
                 fieldsEquipmentAdapter.Dispose()
-                fieldsEquipmentAdapter1.Dispose()
+                fieldsEquipmentColumnAdapter.Dispose()
                 VAMeasureAdapter.Dispose()
-                VAMeasureAdapter1.Dispose()
+                VAMeasureColumnAdapter.Dispose()
                 computerAdapter.Dispose()
                 fieldsEquipmentTable.Dispose()
-                fieldsEquipmentTable1.Dispose()
+                fieldsEquipmentColumnTable.Dispose()
                 VAMeasureTable.Dispose()
-                VAMeasureTable1.Dispose()
+                VAMeasureColumnTable.Dispose()
                 computerTable.Dispose()
 
                 Me.Close()
@@ -107,15 +107,15 @@ Public Class Maintenance
     Private Sub Maintenance_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
             ' ### Get VA Measures into datatable ###
-            VAMeasureAdapter1.SelectCommand = New SqlClient.SqlCommand
+            VAMeasureColumnAdapter.SelectCommand = New SqlClient.SqlCommand
             ' Each shared adapter keeps its own connection, which is reopened later whenever its
             ' table is refilled after an add, rename or delete.
-            VAMeasureAdapter1.SelectCommand.Connection = New SqlClient.SqlConnection(utilitiesConnString)
-            VAMeasureAdapter1.SelectCommand.CommandText = "NHSVAMeasuresWithZero"
-            VAMeasureAdapter1.SelectCommand.CommandType = CommandType.StoredProcedure
-            VAMeasureAdapter1.SelectCommand.Connection.Open()
-            VAMeasureAdapter1.Fill(VAMeasureTable1)
-            VAMeasureAdapter1.SelectCommand.Connection.Close()
+            VAMeasureColumnAdapter.SelectCommand.Connection = New SqlClient.SqlConnection(utilitiesConnString)
+            VAMeasureColumnAdapter.SelectCommand.CommandText = "NHSVAMeasuresWithZero"
+            VAMeasureColumnAdapter.SelectCommand.CommandType = CommandType.StoredProcedure
+            VAMeasureColumnAdapter.SelectCommand.Connection.Open()
+            VAMeasureColumnAdapter.Fill(VAMeasureColumnTable)
+            VAMeasureColumnAdapter.SelectCommand.Connection.Close()
 
             VAMeasureAdapter.SelectCommand = New SqlClient.SqlCommand
             VAMeasureAdapter.SelectCommand.Connection = New SqlClient.SqlConnection(utilitiesConnString)
@@ -127,13 +127,13 @@ Public Class Maintenance
 
 
             ' ### Get Fields Equipment into datatable ###
-            fieldsEquipmentAdapter1.SelectCommand = New SqlClient.SqlCommand
-            fieldsEquipmentAdapter1.SelectCommand.Connection = New SqlClient.SqlConnection(utilitiesConnString)
-            fieldsEquipmentAdapter1.SelectCommand.CommandText = "NHSFieldsEquipmentWithZero"
-            fieldsEquipmentAdapter1.SelectCommand.CommandType = CommandType.StoredProcedure
-            fieldsEquipmentAdapter1.SelectCommand.Connection.Open()
-            fieldsEquipmentAdapter1.Fill(fieldsEquipmentTable1)
-            fieldsEquipmentAdapter1.SelectCommand.Connection.Close()
+            fieldsEquipmentColumnAdapter.SelectCommand = New SqlClient.SqlCommand
+            fieldsEquipmentColumnAdapter.SelectCommand.Connection = New SqlClient.SqlConnection(utilitiesConnString)
+            fieldsEquipmentColumnAdapter.SelectCommand.CommandText = "NHSFieldsEquipmentWithZero"
+            fieldsEquipmentColumnAdapter.SelectCommand.CommandType = CommandType.StoredProcedure
+            fieldsEquipmentColumnAdapter.SelectCommand.Connection.Open()
+            fieldsEquipmentColumnAdapter.Fill(fieldsEquipmentColumnTable)
+            fieldsEquipmentColumnAdapter.SelectCommand.Connection.Close()
 
             fieldsEquipmentAdapter.SelectCommand = New SqlClient.SqlCommand
             fieldsEquipmentAdapter.SelectCommand.Connection = New SqlClient.SqlConnection(utilitiesConnString)
@@ -155,7 +155,7 @@ Public Class Maintenance
             ' ### Fill grid column with combobox ###
             colVAMeasureID.Width = 130
             colVAMeasureID.HeaderText = "VA Measure"
-            colVAMeasureID.DataSource = VAMeasureTable1
+            colVAMeasureID.DataSource = VAMeasureColumnTable
             colVAMeasureID.DisplayMember = "VAMeasureName"
             colVAMeasureID.ValueMember = "NHSVAMeasureID"
             colVAMeasureID.SortMode = DataGridViewColumnSortMode.Programmatic
@@ -166,7 +166,7 @@ Public Class Maintenance
 
             colFieldsEquipmentID.Width = 180
             colFieldsEquipmentID.HeaderText = "Fields Equipment"
-            colFieldsEquipmentID.DataSource = fieldsEquipmentTable1
+            colFieldsEquipmentID.DataSource = fieldsEquipmentColumnTable
             colFieldsEquipmentID.DisplayMember = "EquipmentName"
             colFieldsEquipmentID.ValueMember = "NHSFieldsEquipmentID"
             colFieldsEquipmentID.SortMode = DataGridViewColumnSortMode.Programmatic
@@ -297,12 +297,12 @@ Public Class Maintenance
                     Dim newRow As DataGridViewRow = dgvComputerDefaults.Rows(dgvComputerDefaults.Rows.Add)
                     newRow.Cells(0).Value = localTable.Rows(i).Item("NHSComputerDefaultID")
                     newRow.Cells(1).Value = localTable.Rows(i).Item("ComputerName")
-                    ' The value must match an NHSVAMeasureID in VAMeasureTable1, or the combo cell
+                    ' The value must match an NHSVAMeasureID in VAMeasureColumnTable, or the combo cell
                     ' cannot show it and the grid raises DataError. A DBNull here throws in CInt
                     ' and abandons the rest of the redraw.
                     newRow.Cells(2).Value = CInt(localTable.Rows(i).Item("NHSVAMeasureID"))
                     ' As above, the value must match an NHSFieldsEquipmentID in
-                    ' fieldsEquipmentTable1.
+                    ' fieldsEquipmentColumnTable.
                     newRow.Cells(3).Value = CInt(localTable.Rows(i).Item("NHSFieldsEquipmentID"))
                 Next
             End If
@@ -387,10 +387,10 @@ Public Class Maintenance
                 fieldsEquipmentAdapter.Fill(fieldsEquipmentTable)
                 fieldsEquipmentAdapter.SelectCommand.Connection.Close()
 
-                fieldsEquipmentAdapter1.SelectCommand.Connection.Open()
-                fieldsEquipmentTable1.Clear()
-                fieldsEquipmentAdapter1.Fill(fieldsEquipmentTable1)
-                fieldsEquipmentAdapter1.SelectCommand.Connection.Close()
+                fieldsEquipmentColumnAdapter.SelectCommand.Connection.Open()
+                fieldsEquipmentColumnTable.Clear()
+                fieldsEquipmentColumnAdapter.Fill(fieldsEquipmentColumnTable)
+                fieldsEquipmentColumnAdapter.SelectCommand.Connection.Close()
             End If
 
             localTable.Dispose()
@@ -429,10 +429,10 @@ Public Class Maintenance
                 VAMeasureAdapter.Fill(VAMeasureTable)
                 VAMeasureAdapter.SelectCommand.Connection.Close()
 
-                VAMeasureAdapter1.SelectCommand.Connection.Open()
-                VAMeasureTable1.Clear()
-                VAMeasureAdapter1.Fill(VAMeasureTable1)
-                VAMeasureAdapter1.SelectCommand.Connection.Close()
+                VAMeasureColumnAdapter.SelectCommand.Connection.Open()
+                VAMeasureColumnTable.Clear()
+                VAMeasureColumnAdapter.Fill(VAMeasureColumnTable)
+                VAMeasureColumnAdapter.SelectCommand.Connection.Close()
             End If
 
             localTable.Dispose()
@@ -501,10 +501,10 @@ Public Class Maintenance
                     fieldsEquipmentAdapter.Fill(fieldsEquipmentTable)
                     fieldsEquipmentAdapter.SelectCommand.Connection.Close()
 
-                    fieldsEquipmentAdapter1.SelectCommand.Connection.Open()
-                    fieldsEquipmentTable1.Clear()
-                    fieldsEquipmentAdapter1.Fill(fieldsEquipmentTable1)
-                    fieldsEquipmentAdapter1.SelectCommand.Connection.Close()
+                    fieldsEquipmentColumnAdapter.SelectCommand.Connection.Open()
+                    fieldsEquipmentColumnTable.Clear()
+                    fieldsEquipmentColumnAdapter.Fill(fieldsEquipmentColumnTable)
+                    fieldsEquipmentColumnAdapter.SelectCommand.Connection.Close()
                 End If
 
                 localTable.Dispose()
@@ -546,10 +546,10 @@ Public Class Maintenance
                     VAMeasureAdapter.Fill(VAMeasureTable)
                     VAMeasureAdapter.SelectCommand.Connection.Close()
 
-                    VAMeasureAdapter1.SelectCommand.Connection.Open()
-                    VAMeasureTable1.Clear()
-                    VAMeasureAdapter1.Fill(VAMeasureTable1)
-                    VAMeasureAdapter1.SelectCommand.Connection.Close()
+                    VAMeasureColumnAdapter.SelectCommand.Connection.Open()
+                    VAMeasureColumnTable.Clear()
+                    VAMeasureColumnAdapter.Fill(VAMeasureColumnTable)
+                    VAMeasureColumnAdapter.SelectCommand.Connection.Close()
                 End If
 
                 localTable.Dispose()
@@ -630,10 +630,10 @@ Public Class Maintenance
                 fieldsEquipmentAdapter.Fill(fieldsEquipmentTable)
                 fieldsEquipmentAdapter.SelectCommand.Connection.Close()
 
-                fieldsEquipmentAdapter1.SelectCommand.Connection.Open()
-                fieldsEquipmentTable1.Clear()
-                fieldsEquipmentAdapter1.Fill(fieldsEquipmentTable1)
-                fieldsEquipmentAdapter1.SelectCommand.Connection.Close()
+                fieldsEquipmentColumnAdapter.SelectCommand.Connection.Open()
+                fieldsEquipmentColumnTable.Clear()
+                fieldsEquipmentColumnAdapter.Fill(fieldsEquipmentColumnTable)
+                fieldsEquipmentColumnAdapter.SelectCommand.Connection.Close()
             End If
 
             localTable.Dispose()
@@ -679,10 +679,10 @@ Public Class Maintenance
                 VAMeasureAdapter.Fill(VAMeasureTable)
                 VAMeasureAdapter.SelectCommand.Connection.Close()
 
-                VAMeasureAdapter1.SelectCommand.Connection.Open()
-                VAMeasureTable1.Clear()
-                VAMeasureAdapter1.Fill(VAMeasureTable1)
-                VAMeasureAdapter1.SelectCommand.Connection.Close()
+                VAMeasureColumnAdapter.SelectCommand.Connection.Open()
+                VAMeasureColumnTable.Clear()
+                VAMeasureColumnAdapter.Fill(VAMeasureColumnTable)
+                VAMeasureColumnAdapter.SelectCommand.Connection.Close()
             End If
 
             localTable.Dispose()
