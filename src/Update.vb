@@ -25,45 +25,45 @@ Public Class Update
 
 			Dim _dbName As String = "[" & txtDBName.Text.Replace("]", "]]") & "]"
 
-			Dim _qAdapter As New SqlDataAdapter
+			Dim _branchAdapter As New SqlDataAdapter
 
-			_qAdapter.SelectCommand = New SqlCommand
-			_qAdapter.SelectCommand.Connection = New SqlConnection(_connStr)
-			_qAdapter.SelectCommand.CommandType = CommandType.Text
-			_qAdapter.SelectCommand.CommandText = "SELECT InternalName, BranchID" & _
+			_branchAdapter.SelectCommand = New SqlCommand
+			_branchAdapter.SelectCommand.Connection = New SqlConnection(_connStr)
+			_branchAdapter.SelectCommand.CommandType = CommandType.Text
+			_branchAdapter.SelectCommand.CommandText = "SELECT InternalName, BranchID" & _
 													" FROM " & _dbName & ".dbo.Branch"
 
-			_qAdapter.SelectCommand.Connection.Open()
-			_qAdapter.Fill(branchTable)
-			_qAdapter.SelectCommand.Connection.Close()
-			_qAdapter.Dispose()
+			_branchAdapter.SelectCommand.Connection.Open()
+			_branchAdapter.Fill(branchTable)
+			_branchAdapter.SelectCommand.Connection.Close()
+			_branchAdapter.Dispose()
 
 			cmbBranch.DataSource = branchTable
 			cmbBranch.DisplayMember = "InternalName"
 			cmbBranch.ValueMember = "BranchID"
 			cmbBranch.SelectedIndex = 0
 
-			Dim _qAdapter2 As New SqlDataAdapter
-			Dim _qTable2 As New DataTable
+			Dim _tempPathAdapter As New SqlDataAdapter
+			Dim _tempPathTable As New DataTable
 
-			_qAdapter2.SelectCommand = New SqlCommand
-			_qAdapter2.SelectCommand.Connection = New SqlConnection(_connStr)
-			_qAdapter2.SelectCommand.CommandText = "SELECT TOP 1 C.TempFilePath" & _
+			_tempPathAdapter.SelectCommand = New SqlCommand
+			_tempPathAdapter.SelectCommand.Connection = New SqlConnection(_connStr)
+			_tempPathAdapter.SelectCommand.CommandText = "SELECT TOP 1 C.TempFilePath" & _
 												   " FROM " & _dbName & ".dbo.Computer C" & _
 												   " WHERE C.ComputerName = @ComputerName"
-			_qAdapter2.SelectCommand.Parameters.AddWithValue("@ComputerName", Environment.MachineName)
+			_tempPathAdapter.SelectCommand.Parameters.AddWithValue("@ComputerName", Environment.MachineName)
 
-			_qAdapter2.SelectCommand.Connection.Open()
-			_qAdapter2.Fill(_qTable2)
-			_qAdapter2.SelectCommand.Connection.Close()
-			_qAdapter2.Dispose()
+			_tempPathAdapter.SelectCommand.Connection.Open()
+			_tempPathAdapter.Fill(_tempPathTable)
+			_tempPathAdapter.SelectCommand.Connection.Close()
+			_tempPathAdapter.Dispose()
 
-			If _qTable2.Rows.Count = 0 OrElse _qTable2.Rows(0).Item(0).ToString.Replace(" ", "") = "" Then
+			If _tempPathTable.Rows.Count = 0 OrElse _tempPathTable.Rows(0).Item(0).ToString.Replace(" ", "") = "" Then
 				cookiePath = Environment.GetFolderPath(Environment.SpecialFolder.MyDocuments).TrimEnd("\"c) & "\LastPatient.txt"
 			Else
-				cookiePath = _qTable2.Rows(0).Item(0).ToString.TrimEnd("\"c) & "\LastPatient.txt"
+				cookiePath = _tempPathTable.Rows(0).Item(0).ToString.TrimEnd("\"c) & "\LastPatient.txt"
 			End If
-			_qTable2.Dispose()
+			_tempPathTable.Dispose()
 
 			exePath = System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetExecutingAssembly().Location) & "\NHSReferrals.exe"
 
