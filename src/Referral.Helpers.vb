@@ -559,7 +559,7 @@ Partial Public Class Referral
         httpWReq.Headers.Add("api-key", APIKey)
 
 
-        Dim strm As Stream = CType(httpWReq.GetResponse(), HttpWebResponse).GetResponseStream()
+        Dim strm As Stream = httpWReq.GetResponse().GetResponseStream()
         Dim byteReceived(100000) As Byte
         Dim bytesToRead As Integer = byteReceived.Length
         Dim bytesRead As Integer = 0

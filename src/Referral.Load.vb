@@ -5,10 +5,6 @@ Imports System.Drawing
 Partial Public Class Referral
     Inherits System.Windows.Forms.Form
 
-    '-- form variables
-
-    '-- temp tables to store dropdown source data
-
     Private Sub Referral_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
 

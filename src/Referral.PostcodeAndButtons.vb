@@ -18,10 +18,6 @@ Partial Public Class Referral
         Public referralURL As String
     End Structure
 
-    'Variables required for connection to utilities database and determining saving behaviour of the referral
-
-    'Variables required for PostCoder lookup
-
     'Use a postcoder look up to find the address
     Private Sub txtGuardianPostcode_Validated(ByVal sender As Object, ByVal e As EventArgs) Handles txtGuardianPostcode.Validated
         'Makes sure a postcode is actually entered before making the call to the postcoder
@@ -75,10 +71,10 @@ Partial Public Class Referral
     ''' </summary>
     Public Function PostCoderLookup(ByVal postcode As String) As PostCoderService.ThrfareAddressResult
         'Connects to the postcoder and carries out the lookup
-        Dim rec As New PostCoderWebSOAPPortTypeClient
+        Dim client As New PostCoderWebSOAPPortTypeClient
         Dim ThrfareResult As PostCoderService.ThrfareAddressResult
-        ThrfareResult = rec.getThrfareAddresses(postcode, "VBNetTestThoroughfare", PCUsername, PCPassword)
-        rec.Close()
+        ThrfareResult = client.getThrfareAddresses(postcode, "VBNetTestThoroughfare", PCUsername, PCPassword)
+        client.Close()
 
         'Increment the postcode lookup counter in Utilities
         Dim da As New SqlDataAdapter

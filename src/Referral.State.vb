@@ -6,6 +6,7 @@ Imports System.ServiceModel
 Partial Public Class Referral
     Inherits System.Windows.Forms.Form
 
+    'Variables required for connection to utilities database and determining saving behaviour of the referral
     Private saveWarning As Boolean = False
     Private formLoading As Boolean = False
     Private serviceGUID As String = ""
@@ -14,8 +15,10 @@ Partial Public Class Referral
     Private ODSCode As String = ""
     Private branchAddress1 As String = "", branchAddress2 As String = "", branchAddress3 As String = "", branchAddress4 As String = "", branchPostcode As String = "", branchEmail As String = "", branchPhone As String = ""
     Private AILeft As String = "", AIRight As String = "", AIOther As String = ""
+    'Variables required for PostCoder lookup
     Private PCLookup As Boolean = False
     Private PCUsername As String = "", PCPassword As String = "", PCCalled As String = ""
+    'DataTables to hold staticly held dropdown options
     ''' <summary>
     ''' Each name in this list gets its own new DataTable rather than a shared one. All seven are
     ''' disposed together when the form closes.

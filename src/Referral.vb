@@ -82,6 +82,5 @@ Partial Public Class Referral
     Private glPatientFoldersPath As String
     Private glPatientIdentifier As Integer
     Private glGlobalFolderPaths As Boolean
-    'DataTables to hold staticly held dropdown options
 
 End Class
