@@ -7,7 +7,6 @@ Imports System.ServiceModel
 Imports ConfigurationLibrary_vb
 
 Partial Public Class Referral
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' This asks the selected supplier's service for the status of a submitted referral, shows it,

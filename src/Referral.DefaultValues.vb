@@ -1,7 +1,6 @@
 Imports System.Data.SqlClient
 
 Partial Public Class Referral
-    Inherits Form
 
     ''' <summary>
     ''' Fills the referral form from the first row returned for glPatientID. When clear is True, the

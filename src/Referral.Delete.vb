@@ -1,5 +1,4 @@
 Partial Public Class Referral
-    Inherits System.Windows.Forms.Form
 
     '******************************************************************************
     'btnDelete click handler

@@ -1,5 +1,4 @@
 Partial Class Referral
-    Inherits System.Windows.Forms.Form
 
     Friend WithEvents lblGPPractice As System.Windows.Forms.Label
     Friend WithEvents txtGPTitle As System.Windows.Forms.TextBox

@@ -17,7 +17,6 @@ Imports Newtonsoft.Json
 Imports Newtonsoft.Json.Linq
 
 Partial Public Class Referral
-    Inherits System.Windows.Forms.Form
 
 
 #Region "Triggers for unsaved form flag"

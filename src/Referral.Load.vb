@@ -3,7 +3,6 @@ Imports System.Data.SqlClient
 Imports System.Drawing
 
 Partial Public Class Referral
-    Inherits System.Windows.Forms.Form
 
     Private Sub Referral_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try

@@ -1,7 +1,6 @@
 Imports System.Data.SqlClient
 
 Partial Public Class Referral
-    Inherits Form
 
     ''' <summary>
     ''' Loads one referral by glNHSReferralID through stored procedures and fills the screen.

@@ -1,5 +1,4 @@
 Partial Class Referral
-    Inherits System.Windows.Forms.Form
 
     Friend WithEvents pbPatient As System.Windows.Forms.PictureBox
     Friend WithEvents btnGetDefaults As System.Windows.Forms.PictureBox

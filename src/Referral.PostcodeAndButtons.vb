@@ -9,7 +9,6 @@ Imports System.Data.SqlClient
 Imports System.Windows.Forms
 
 Partial Public Class Referral
-    Inherits System.Windows.Forms.Form
 
     'Struct to hold the output of the JSON submission from the JADE servers for NHS Referrals.
     Private Structure ReturnJSON

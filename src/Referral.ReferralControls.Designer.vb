@@ -1,5 +1,4 @@
 Partial Class Referral
-    Inherits System.Windows.Forms.Form
 
     Friend WithEvents chkFundus As System.Windows.Forms.CheckBox
     Friend WithEvents chkCycloplegic As System.Windows.Forms.CheckBox

@@ -6,7 +6,6 @@ Imports ConfigurationLibrary_vb.PatientEvents
 Imports ConfigurationLibrary_vb.RecallDates
 Imports Newtonsoft.Json
 Partial Public Class Referral
-    Inherits Form
 
     Private Sub cmbUrgency_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbUrgency.SelectedIndexChanged
         ' Populating or setting the combo boxes during load also raises SelectedIndexChanged. The

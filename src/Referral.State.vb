@@ -4,7 +4,6 @@ Imports System.Data.SqlClient
 Imports System.ServiceModel
 
 Partial Public Class Referral
-    Inherits System.Windows.Forms.Form
 
     'Variables required for connection to utilities database and determining saving behaviour of the referral
     Private saveWarning As Boolean = False

@@ -6,7 +6,6 @@ Imports System.Net
 Imports Newtonsoft.Json
 
 Partial Public Class Referral
-    Inherits System.Windows.Forms.Form
 
     ''' <summary>
     ''' Confirms with the user, makes sure a supplier is chosen, and saves pending changes. It then
